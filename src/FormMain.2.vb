@@ -1,0 +1,50 @@
+Imports System.Collections.Generic
+Partial Public Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    'Required by the Windows Form Designer
+
+    Public matlist As New List(Of String)
+    Dim msgboxed As Boolean = False
+
+    Dim d As Date = Date.Now
+
+    Public WithEvents icq As New vbicq4
+    Public uCMDS As New List(Of user_cmd)
+
+    ''' <summary>
+    ''' Code page 1251 is Windows Cyrillic, available on .NET Framework without registering an
+    ''' encoding provider.
+    ''' </summary>
+    Public ENC As Text.Encoding = System.Text.Encoding.GetEncoding(1251)
+
+    Dim rooms As New List(Of room)
+    Public users As New List(Of user)
+    ''' <summary>
+    ''' VB array bounds are inclusive, so this holds 201 entries, indexes 0 through 200.
+    ''' </summary>
+    Dim MainBuff(200) As uin_msg
+
+    Dim online As Boolean = False 'òåêóùèé ñòàòóñ
+    Public state As New List(Of Int64) 'èñòîðèÿ ïåðåõîäà ìåæäó èê-ñòàòóñàìè
+    Private ind As Int64 = 0
+
+    Private list As New List(Of String)
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' Kept in Finally so the base form is still disposed if disposing components throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+End Class
