@@ -9,7 +9,7 @@ Partial Public Class FormMain
 
     Dim d As Date = Date.Now
 
-    Public WithEvents icq As New vbicq4
+    Public WithEvents icq As New Messaging.SignOnClient
     Public uCMDS As New List(Of user_cmd)
 
     ''' <summary>
@@ -30,6 +30,56 @@ Partial Public Class FormMain
     Private ind As Int64 = 0
 
     Private list As New List(Of String)
+
+    Public Delegate Sub INVCON()
+    Public Delegate Sub INVDISCON()
+    Public Delegate Sub INVERR(ByVal Description As String)
+    Public Delegate Sub INVMSG(ByVal uin As String, ByVal message As String)
+
+    Public Structure user
+        Dim uin As String
+        Dim room_id As Integer
+        Dim timestamp As Date
+        Dim LastMsgID As Long
+        Public Sub New(ByVal _uin As String, ByVal _room_id As Integer)
+            uin = _uin
+            room_id = _room_id
+            timestamp = Now
+        End Sub
+    End Structure
+
+    Public Structure Chatmsg
+        Dim id As Long
+        Dim timestamp As Date
+        Dim msg As String
+        Dim uin As String
+    End Structure
+
+    Public Structure room
+        Dim name As String
+        Dim fixed As Boolean
+        Dim buff() As Chatmsg
+        Public Sub New(ByVal _name As String, ByVal _fixed As Boolean)
+            name = _name
+            fixed = _fixed
+            ReDim buff(0 To chsiz)
+        End Sub
+    End Structure
+
+    Public Structure uin_msg
+        Dim uin As String
+        Dim msg As String
+        Public Sub New(ByVal _uin As String, ByVal _msg As String)
+            uin = _uin
+            msg = _msg
+        End Sub
+    End Structure
+
+    Public Structure user_cmd
+        Dim cmd As String
+        Dim type As String
+        Dim path As String
+    End Structure
 
     Public Sub New()
         InitializeComponent()

@@ -39,7 +39,7 @@ Partial Public Class FormMain
         ConMain.Execute("delete * from user_commands")
         ' One recordset object serves all four tables; each CLOSE has to come before the next
         ' SELECTSQL reopens it on another table.
-        Dim ss As New DORRODOR_BASE_ENIGE(ConMain)
+        Dim ss As New IBK_BASE_ENIGE(ConMain)
         ss.SELECTSQL("select * from user_commands", True)
         ' An empty list skips the loop, so the table is left with no rows.
         For i = 0 To uCMDS.Count - 1

@@ -509,7 +509,7 @@ Partial Public Class FormMain
         Refreshlogs()
         trace("Подключаемся...")
         icq.UIN = text_UIN.Text
-        icq.pass = text_PASS.Text
+        icq.Password = text_PASS.Text
         icq.connect(GetStatus(combo_STATUS.Text))
         online = True
     End Sub

@@ -13,30 +13,30 @@ Partial Public Class FormMain
 	''' <summary>
 	''' Text not listed here returns the enum's zero value.
 	''' </summary>
-	Private Function GetStatus(ByVal txt As String) As ICQ_Status
+	Private Function GetStatus(ByVal txt As String) As Messaging.SignOnClient.UserStatus
 		Select Case txt
 			Case "В сети"
-				Return ICQ_Status.online
+				Return Messaging.SignOnClient.UserStatus.Online
 			Case "Готов поболтать"
-				Return ICQ_Status.FFC
+				Return Messaging.SignOnClient.UserStatus.FreeForChat
 			Case "Злой"
-				Return ICQ_Status.cruel
+				Return Messaging.SignOnClient.UserStatus.WebFlag
 			Case "Депрессия"
-				Return ICQ_Status.depr
+				Return Messaging.SignOnClient.UserStatus.Birthday
 			Case "Дома"
-				Return ICQ_Status.home
+				Return Messaging.SignOnClient.UserStatus.HideIp
 			Case "На работе"
-				Return ICQ_Status.working
+				Return Messaging.SignOnClient.UserStatus.ShowIp
 			Case "Кушаю"
-				Return ICQ_Status.eat
+				Return Messaging.SignOnClient.UserStatus.WebAware
 			Case "Отошел"
-				Return ICQ_Status.away
+				Return Messaging.SignOnClient.UserStatus.Away
 			Case "Недоступен"
-				Return ICQ_Status.NA
+				Return Messaging.SignOnClient.UserStatus.NotAvailable
 			Case "Занят"
-				Return ICQ_Status.Occupied
-			Case "Небеспокоить"
-				Return ICQ_Status.DND
+				Return Messaging.SignOnClient.UserStatus.Occupied
+			Case "Не беспокоить"
+				Return Messaging.SignOnClient.UserStatus.DoNotDisturb
 		End Select
 	End Function
 
@@ -144,7 +144,7 @@ Partial Public Class FormMain
 
 #Region "Обработка kt4, ответы на события icq.dll"
 
-	Private Sub icq_onConnect() Handles icq.onConnect
+	Private Sub icq_onConnect() Handles icq.Online
 		If Me.InvokeRequired Then
 			' The event can come from a non-UI thread, so it is re-posted to the form's thread
 			' without blocking the caller.
@@ -157,7 +157,7 @@ Partial Public Class FormMain
 		End If
 	End Sub
 
-	Private Sub icq_onDisconnect() Handles icq.onDisconnect
+	Private Sub icq_onDisconnect() Handles icq.Connected
 		If Me.InvokeRequired Then
 			Me.BeginInvoke(New INVDISCON(AddressOf icq_onDisconnect))
 		Else
@@ -165,7 +165,7 @@ Partial Public Class FormMain
 		End If
 	End Sub
 
-	Private Sub icq_onError(ByVal Description As String) Handles icq.onError
+	Private Sub icq_onError(ByVal Description As String) Handles icq.Failed
 		If Me.InvokeRequired Then
 			Me.BeginInvoke(New INVERR(AddressOf icq_onError), Description)
 		Else

@@ -8,7 +8,7 @@ Partial Public Class FormMain
     ''' whose text prefixes the upper-cased message, otherwise the text is relayed to the sender's
     ''' room. Only one branch runs per message.
     ''' </summary>
-    Private Sub icq_onMessage(ByVal uin As String, ByVal message As String) Handles icq.onMessage
+    Private Sub icq_onMessage(ByVal uin As String, ByVal message As String) Handles icq.MessageReceived
         ' The handler reads and changes form controls, so a call from another thread is re-posted
         ' to the UI thread. BeginInvoke returns at once, and Exit Sub stops the same message from
         ' also being handled on the calling thread.
@@ -46,7 +46,7 @@ Partial Public Class FormMain
                 ' With automatic removal on, one leading "!" is dropped before any command
                 ' matching. With it off, such text gets the "!" reply near the end instead of
                 ' being relayed.
-                If Left(message, 1) = "!" Then message = Right(message, message.Length - 1)
+                If Strings.Left(message, 1) = "!" Then message = Strings.Right(message, message.Length - 1)
             End If
 
             message = httpkill(message)
@@ -67,7 +67,7 @@ Partial Public Class FormMain
                 ' Custom commands are tested before every built-in one. A custom command whose
                 ' text is a prefix of a built-in one, such as "SET" for SETREKL, takes that
                 ' command over. A custom command with an empty cmd matches every message.
-                If Left(message_uc, uCMDS(j).cmd.Length) = UCase(uCMDS(j).cmd) Then
+                If Strings.Left(message_uc, uCMDS(j).cmd.Length) = UCase(uCMDS(j).cmd) Then
                     If uCMDS(j).type = "Отправить текст" Then
                         If File.Exists(uCMDS(j).path) = True Then
                             ' Both outcomes end handling, so the text is never relayed to a room.
@@ -93,7 +93,7 @@ Partial Public Class FormMain
 
             'эти команды всегда доступны
 
-            If Left(message_uc, 7) = "SETREKL" Then
+            If Strings.Left(message_uc, 7) = "SETREKL" Then
                 If uin = text_admuin.Text Then
                     reklama = GetAtrib(message)
 
@@ -102,21 +102,21 @@ Partial Public Class FormMain
                 Else
                     Send("Команда недоступна", uin, True)
                 End If
-            ElseIf Left(message_uc, 6) = "REKLON" Then
+            ElseIf Strings.Left(message_uc, 6) = "REKLON" Then
                 If uin = text_admuin.Text Then
                     check_addrekl.Checked = True
                     Send("Реклама включена", uin, True)
                 Else
                     Send("Команда недоступна", uin, True)
                 End If
-            ElseIf Left(message_uc, 7) = "REKLOFF" Then
+            ElseIf Strings.Left(message_uc, 7) = "REKLOFF" Then
                 If uin = text_admuin.Text Then
                     check_addrekl.Checked = False
                     Send("Реклама отключена", uin, True)
                 Else
                     Send("Команда недоступна", uin, True)
                 End If
-            ElseIf Left(message_uc, 8) = "SETMODER" Then
+            ElseIf Strings.Left(message_uc, 8) = "SETMODER" Then
                 If uin = text_admuin.Text Then
                     Dim moder As String = GetAtrib(message)
                     If userbase.IsRegUser(moder) = True Then
@@ -131,7 +131,7 @@ Partial Public Class FormMain
                 Else
                     Send("Команда недоступна", uin, True)
                 End If
-            ElseIf Left(message_uc, 8) = "DELMODER" Then
+            ElseIf Strings.Left(message_uc, 8) = "DELMODER" Then
                 If uin = text_admuin.Text Then
                     Dim moder As String = GetAtrib(message)
                     If userbase.IsRegUser(moder) = True Then
@@ -145,7 +145,7 @@ Partial Public Class FormMain
                 Else
                     Send("Команда недоступна", uin, True)
                 End If
-            ElseIf Left(message_uc, cmd_read_info.Text.Length) = UCase(cmd_read_info.Text) Then
+            ElseIf Strings.Left(message_uc, cmd_read_info.Text.Length) = UCase(cmd_read_info.Text) Then
                 Dim _nik As String = GetAtrib(message)
                 Dim _uin As String = userbase.nik2uin(_nik)
                 If _uin = 0 Then
@@ -153,7 +153,7 @@ Partial Public Class FormMain
                 Else
                     Send(userbase.GetInfo(_uin), uin, True)
                 End If
-            ElseIf Left(message_uc, cmd_users_room.Text.Length) = UCase(cmd_users_room.Text) Then 'список юзеров в комнате
+            ElseIf Strings.Left(message_uc, cmd_users_room.Text.Length) = UCase(cmd_users_room.Text) Then 'список юзеров в комнате
                 Dim rn As String = GetAtrib(message)
                 ' With no room named, the list defaults to the sender's current room, or to the
                 ' room in TextBox79 when the sender is not in the chat.
@@ -175,18 +175,18 @@ Partial Public Class FormMain
                 Next
                 If msg = "" Then msg = TextBox73.Text Else msg = TextBox74.Text & rn & TextBox75.Text & vbNewLine & msg
                 Send(msg, uin, True)
-            ElseIf Left(message_uc, cmd_users_all.Text.Length) = UCase(cmd_users_all.Text) Then 'список всех юзеров в чате
+            ElseIf Strings.Left(message_uc, cmd_users_all.Text.Length) = UCase(cmd_users_all.Text) Then 'список всех юзеров в чате
                 msg = GetUsers()
                 Send(msg, uin, True)
 
-            ElseIf Left(message_uc, cmd_help.Text.Length) = UCase(cmd_help.Text) Then
+            ElseIf Strings.Left(message_uc, cmd_help.Text.Length) = UCase(cmd_help.Text) Then
                 Send(userbase.ReadString("help"), uin, True)
 
 
-            ElseIf Left(message_uc, cmd_rules.Text.Length) = UCase(cmd_rules.Text) Then
+            ElseIf Strings.Left(message_uc, cmd_rules.Text.Length) = UCase(cmd_rules.Text) Then
                 Send(userbase.ReadString("rules"), uin, True)
 
-            ElseIf Left(message_uc, cmd_sup.Text.Length) = UCase(cmd_sup.Text) Then
+            ElseIf Strings.Left(message_uc, cmd_sup.Text.Length) = UCase(cmd_sup.Text) Then
                 Dim txt As String = GetAtrib(message)
                 If txt = "" Then
                     Send(TextBox2.Text, uin, True)
@@ -199,7 +199,7 @@ Partial Public Class FormMain
                     Send(TextBox3.Text, uin, True)
                 End If
 
-            ElseIf Left(message_uc, cmd_top.Text.Length) = UCase(cmd_top.Text) Then
+            ElseIf Strings.Left(message_uc, cmd_top.Text.Length) = UCase(cmd_top.Text) Then
                 Send(userbase.GetRatingTop10(Val(text_topl.Text)), uin, True)
             Else
 
@@ -207,7 +207,7 @@ Partial Public Class FormMain
                 ' to match.
                 isAdmin = userbase.IsModerUser(uin)
 
-                If Left(message_uc, cmd_kik.Text.Length) = UCase(cmd_kik.Text) Then 'кик
+                If Strings.Left(message_uc, cmd_kik.Text.Length) = UCase(cmd_kik.Text) Then 'кик
                     If isAdmin = True Or uin = text_admuin.Text Then
                         Dim par As String = GetAtrib(message)
                         If par <> "" Then
@@ -230,7 +230,7 @@ Partial Public Class FormMain
                     Else
                         Send(TextBox5.Text, uin, True)
                     End If
-                ElseIf Left(message_uc, cmd_ban.Text.Length) = UCase(cmd_ban.Text) Then 'бан
+                ElseIf Strings.Left(message_uc, cmd_ban.Text.Length) = UCase(cmd_ban.Text) Then 'бан
                     If isAdmin = True Or uin = text_admuin.Text Then
                         Dim par As String = GetAtrib(message)
                         Dim days As Long
@@ -245,7 +245,7 @@ Partial Public Class FormMain
                             ' The days field is cut to 6 characters before Val, so the longest
                             ' term is 999999; "1234567" becomes 123456. A non-numeric field gives
                             ' 0 and still passes the days >= 0 test.
-                            If tmp.Length > 6 Then tmp = Left(tmp, 6)
+                            If tmp.Length > 6 Then tmp = Strings.Left(tmp, 6)
                             days = Val(tmp)
                             ' Ban takes three ';'-separated parts: days, nick and reason. The
                             ' trimmed nick and reason must be non-empty.
@@ -278,7 +278,7 @@ Partial Public Class FormMain
                     Else
                         Send(TextBox5.Text, uin, True)
                     End If
-                ElseIf Left(message_uc, cmd_stat.Text.Length) = UCase(cmd_stat.Text) Then 'СТАТИСТИКА ЧАТА
+                ElseIf Strings.Left(message_uc, cmd_stat.Text.Length) = UCase(cmd_stat.Text) Then 'СТАТИСТИКА ЧАТА
                     Dim stats As String = TextBox80.Text & vbNewLine & vbNewLine
                     stats = stats & l1.Text & ": " & s1.Text & vbNewLine
                     stats = stats & l2.Text & ": " & s2.Text & vbNewLine
@@ -291,7 +291,7 @@ Partial Public Class FormMain
 
                     Send(stats, uin, True)
                 ElseIf nik = "" Then 'АНКЕТА НЕ ЗАПОЛНЕНА
-                    If Left(message_uc, cmd_reg.Text.Length) = UCase(cmd_reg.Text) Then ' REG <имя>
+                    If Strings.Left(message_uc, cmd_reg.Text.Length) = UCase(cmd_reg.Text) Then ' REG <имя>
                         Dim nn As String = GetAtrib(message)
                         Dim noerr As Boolean
 
@@ -312,7 +312,7 @@ Partial Public Class FormMain
                 Else 'АНКЕТА ЗАПОЛНЕНА : list of commands for users of chat
 
                     '''' UINFO '''''
-                    If Left(message_uc, cmd_uinfo.Text.Length) = UCase(cmd_uinfo.Text) Then 'uinfo
+                    If Strings.Left(message_uc, cmd_uinfo.Text.Length) = UCase(cmd_uinfo.Text) Then 'uinfo
                         Dim tuin As String = GetAtrib(message)
                         ' UIN arguments lose spaces and hyphens: "123-456-789" becomes
                         ' "123456789", which passes the 5-to-9-character, non-zero test.
@@ -329,7 +329,7 @@ Partial Public Class FormMain
 
                         End If
                         '''''''''''''''''''''' INVITE '''''''''''''''''''''''
-                    ElseIf Left(message_uc, cmd_inv.Text.Length) = UCase(cmd_inv.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_inv.Text.Length) = UCase(cmd_inv.Text) Then
                         Dim invuin As String = GetAtrib(message)
                         invuin = invuin.Replace(" ", "")
                         invuin = invuin.Replace("-", "")
@@ -351,7 +351,7 @@ Partial Public Class FormMain
                             End If
                         End If
                         ''''''''''''''''''''''''' SENDRAT
-                    ElseIf Left(message_uc, cmd_sendrat.Text.Length) = UCase(cmd_sendrat.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_sendrat.Text.Length) = UCase(cmd_sendrat.Text) Then
 
                         Dim pars As String = GetAtrib(message)
                         ' Transfer takes "amount;nick". The amount must be positive and no more
@@ -392,7 +392,7 @@ Partial Public Class FormMain
                             End If
                         End If
                         '''''''''''''''''''''' VICTORINA '''''''''''''''''''''''
-                    ElseIf Left(message_uc, cmd_vic.Text.Length) = UCase(cmd_vic.Text) Then 'victorina
+                    ElseIf Strings.Left(message_uc, cmd_vic.Text.Length) = UCase(cmd_vic.Text) Then 'victorina
                         Dim ans As String = GetAtrib(message)
                         If Check_vicon.Checked = True Then
                             If vicon = True Then
@@ -414,19 +414,19 @@ Partial Public Class FormMain
                             Send(TextBox102.Text, uin, True)
                         End If
                         '''''''''''''''''''''' votes list
-                    ElseIf Left(message_uc, cmd_vote.Text.Length) = UCase(cmd_vote.Text) Then 'голосование
+                    ElseIf Strings.Left(message_uc, cmd_vote.Text.Length) = UCase(cmd_vote.Text) Then 'голосование
                         If check_voteson.Checked = True Then
                             Send(TextBox87.Text & vbNewLine & maintext.Text & vbNewLine & vbNewLine & TextBox88.Text & vbNewLine & GetVotes() & TextBox89.Text & " " & cmd_ivote.Text & " " & TextBox90.Text, uin, True)
                         Else
                             Send(TextBox91.Text, uin, True)
                         End If
 
-                    ElseIf Left(message_uc, cmd_voteres.Text.Length) = UCase(cmd_voteres.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_voteres.Text.Length) = UCase(cmd_voteres.Text) Then
                         ' This branch is reached only if cmd_vote's text is not a prefix of
                         ' cmd_voteres's, because the vote branch is tested first. The same holds
                         ' for cmd_ivote.
                         Send(TextBox97.Text & vbNewLine & text_votesres.Text, uin, True)
-                    ElseIf Left(message_uc, cmd_ivote.Text.Length) = UCase(cmd_ivote.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_ivote.Text.Length) = UCase(cmd_ivote.Text) Then
 
                         ' Each UIN votes once. The flag is set only after iVote counts the vote.
                         If userbase.IsVoted(uin) = True Then Send(TextBox96.Text, uin, True) : Exit Sub
@@ -443,7 +443,7 @@ Partial Public Class FormMain
                         iVote(vn)
                         userbase.SetVoted(uin)
                         Send(TextBox95.Text, uin, True)
-                    ElseIf Left(message_uc, cmd_rename.Text.Length) = UCase(cmd_rename.Text) Then 'RENAME
+                    ElseIf Strings.Left(message_uc, cmd_rename.Text.Length) = UCase(cmd_rename.Text) Then 'RENAME
                         ' Rename, join, room entry and room creation refuse banned users. The
                         ' other profile commands here do not check the ban.
                         If userbase.IsBanUser(uin) = True Then Send(userbase.GetBanSubj(uin), uin, True) : Exit Sub
@@ -458,7 +458,7 @@ Partial Public Class FormMain
                             SendToAllRooms(TextBox9.Text & " " & nickna & TextBox63.Text & " " & nickno)
                         End If
                         '############# GO +++++++++++++++++++++++
-                    ElseIf Left(message_uc, cmd_go.Text.Length) = UCase(cmd_go.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_go.Text.Length) = UCase(cmd_go.Text) Then
                         If userbase.IsBanUser(uin) = True Then Send(userbase.GetBanSubj(uin), uin, True) : Exit Sub
                         ' A UIN may hold only one place in users.
                         For i = 0 To users.Count - 1 'если уже есть на сервере
@@ -476,7 +476,7 @@ Partial Public Class FormMain
                         Else
                             Send(TextBox21.Text, uin, True)
                         End If
-                    ElseIf Left(message_uc, cmd_room_go.Text.Length) = UCase(cmd_room_go.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_room_go.Text.Length) = UCase(cmd_room_go.Text) Then
                         If userbase.IsBanUser(uin) = True Then Send(userbase.GetBanSubj(uin), uin, True) : Exit Sub
 
                         Dim rn As String = GetAtrib(message)
@@ -524,7 +524,7 @@ Partial Public Class FormMain
                         Else
                             Send(TextBox18.Text, uin, True)
                         End If
-                    ElseIf Left(message_uc, cmd_exit.Text.Length) = UCase(cmd_exit.Text) Then
+                    ElseIf Strings.Left(message_uc, cmd_exit.Text.Length) = UCase(cmd_exit.Text) Then
                         Dim ok As Boolean = False
 
                         ' Exit For is required after RemoveAt. The loop bound was fixed at the
@@ -544,7 +544,7 @@ Partial Public Class FormMain
                             Send(TextBox13.Text, uin, True)
                         End If
 
-                    ElseIf Left(message_uc, cmd_setcity.Text.Length) = UCase(cmd_setcity.Text) Then ' setcity
+                    ElseIf Strings.Left(message_uc, cmd_setcity.Text.Length) = UCase(cmd_setcity.Text) Then ' setcity
                         Dim city As String = GetAtrib(message)
 
                         ' An empty argument is still stored and clears the city; only the reply
@@ -556,7 +556,7 @@ Partial Public Class FormMain
                         Else
                             Send(TextBox36.Text, uin, True)
                         End If
-                    ElseIf Left(message_uc, cmd_set_info.Text.Length) = UCase(cmd_set_info.Text) Then ' setinfo 
+                    ElseIf Strings.Left(message_uc, cmd_set_info.Text.Length) = UCase(cmd_set_info.Text) Then ' setinfo 
                         Dim info As String = GetAtrib(message)
 
                         userbase.SetInfo(uin, info)
@@ -566,7 +566,7 @@ Partial Public Class FormMain
                         Else
                             Send(TextBox33.Text, uin, True)
                         End If
-                    ElseIf Left(message_uc, cmd_room_create.Text.Length) = UCase(cmd_room_create.Text) Then ' сreate  
+                    ElseIf Strings.Left(message_uc, cmd_room_create.Text.Length) = UCase(cmd_room_create.Text) Then ' сreate  
                         If userbase.IsBanUser(uin) = True Then Send(userbase.GetBanSubj(uin), uin, True) : Exit Sub
                         Dim rn As String = GetAtrib(message)
                         If rn <> "" Then
@@ -629,7 +629,7 @@ Partial Public Class FormMain
                             Send(TextBox18.Text, uin, True)
                         End If
 
-                    ElseIf check_vkill.Checked = False And Left(message, 1) = "!" Then 'для авто-удаления восклицательного знака
+                    ElseIf check_vkill.Checked = False And Strings.Left(message, 1) = "!" Then 'для авто-удаления восклицательного знака
                         ' When removal is on, message has already lost its leading "!", so this
                         ' branch is reached only with removal off.
                         Send(TextBox48.Text, uin, True)
@@ -664,7 +664,7 @@ Partial Public Class FormMain
                         ' Messages are cut to text_msglimit characters: with a limit of 200, a
                         ' 250-character message keeps its first 200. A non-numeric limit gives 0,
                         ' which cuts every message to an empty string.
-                        If Len(message) > Val(text_msglimit.Text) Then message = Left(message, Val(text_msglimit.Text))
+                        If Len(message) > Val(text_msglimit.Text) Then message = Strings.Left(message, Val(text_msglimit.Text))
 
                         ' With city display on and a city set, the line starts with the city in
                         ' upper case, e.g. "[PARIS]nick: hi". IIf evaluates both branches, so the

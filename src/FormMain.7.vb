@@ -232,7 +232,7 @@ Partial Public Class FormMain
             trace("Бот вылетел. Перезаходим...")
             trace("Подключаемся...")
             icq.UIN = text_UIN.Text
-            icq.pass = text_PASS.Text
+            icq.Password = text_PASS.Text
             icq.connect(GetStatus(combo_STATUS.Text))
         Else
             uppps = uppps + 1

@@ -238,4 +238,71 @@ Partial Public Class FormMain
 		Me.RefStat()
 	End Sub
 
+	Public Sub RefStat()
+		Dim s As String = ""
+		For counter As Long = 0 To Me.list_votes.Items.Count - 1
+			s = s & Me.list_votes.Items(counter) & " - " & Me.state(counter) & vbNewLine
+		Next
+		Me.text_votesres.Text = s
+	End Sub
+
+	Private Sub rtab1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtab1.CheckedChanged
+		If Me.rtab1.Checked Then Me.newssend.BringToFront()
+	End Sub
+
+	Private Sub rtab2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtab2.CheckedChanged
+		If Me.rtab2.Checked Then Me.dialog_golo.BringToFront()
+	End Sub
+
+	Private Sub rtab3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtab3.CheckedChanged
+		If Me.rtab3.Checked Then Me.Group_vic.BringToFront()
+	End Sub
+
+	' Recipients of the news being sent and how many of them have had it.
+	Dim newslist As New List(Of String)
+	Dim newspos As Integer
+
+	Private Sub butt_news_start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_news_start.Click
+		' A new list is made only when the last one is done; after a pause sending goes on.
+		If newspos >= newslist.Count Then
+			newslist.Clear()
+			newspos = 0
+			Dim temp As New IBK_BASE_ENIGE(ConMain)
+			temp.SELECTSQL("select uin, city from main", False)
+			Do While Not temp.EOF
+				Dim nuin As String = Trim(temp.GETVALUE("uin"))
+				Dim inchat As Boolean = GetUserId(nuin) <> -1
+				If rb_news1.Checked Or (rb_news2.Checked And inchat) Or (rb_news3.Checked And Not inchat) Then
+					If Not check_cityfilter.Checked Or UCase(Trim(temp.GETVALUE("city") & "")) = UCase(Trim(text_city.Text)) Then newslist.Add(nuin)
+				End If
+				temp.MOVENEXT()
+			Loop
+			temp.CLOSE()
+			temp = Nothing
+			pb_news.Maximum = newslist.Count
+			pb_news.Value = 0
+		End If
+		butt_news_start.Enabled = False
+		butt_news_pause.Enabled = True
+		Timer_news.Enabled = True
+	End Sub
+
+	Private Sub butt_news_pause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_news_pause.Click
+		Timer_news.Enabled = False
+		butt_news_start.Enabled = True
+		butt_news_pause.Enabled = False
+	End Sub
+
+	Private Sub Timer_news_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_news.Tick
+		' treck_news runs from 1, one message in 10 seconds, to 10, one a second.
+		Timer_news.Interval = (11 - treck_news.Value) * 1000
+		If newspos < newslist.Count Then
+			Send(maintext_news.Text, newslist(newspos))
+			newspos += 1
+		End If
+		pb_news.Value = newspos
+		label_newsstat.Text = "Отправлено " & newspos & " из " & newslist.Count
+		If newspos >= newslist.Count Then butt_news_pause_Click(sender, e)
+	End Sub
+
 End Class

@@ -1,0 +1,33 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub FirstStartWritesTheBundledDatabaseAndDefaultTexts()
+        EnsureStarted()
+        Assert.True(File.Exists(AppDir & "base.mdb"))
+        Assert.Contains("Файл базы base.mdb установлен в дирректорию с программой.", Shown)
+        For Each table As String In {"cenz_base", "rooms", "settings", "strings", "user_commands", "vote", "voteds"}
+            Dim rs As New ADODB.Recordset
+            rs.Open("select * from " & table, Main.ConMain)
+            rs.Close()
+        Next
+        Assert.StartsWith("Справка ICQ чат бота:", telmebex.userbase.ReadString("help"))
+        Assert.StartsWith("Правила чата:", telmebex.userbase.ReadString("rules"))
+        Assert.StartsWith("Вы приглашены в этот чат.", telmebex.userbase.ReadString("invite"))
+        Assert.Contains("текст рекламы", telmebex.userbase.ReadString("rekl"))
+        Assert.Equal(Main.TabControl1.TabPages.Count, Main.TabControl1.TabPages.Cast(Of TabPage).Count(Function(t) t.Controls.Count > 0))
+    End Sub
+
+End Class
+
+Public Class ConnectionTests
+
+    <Fact>
+    Public Sub ConnectButtonSignsOnAndTheLogSaysOnline()
+        EnsureOnline()
+        Assert.True(Server.IsOnline(BotUin))
+        Assert.False(Main.butt_online.Enabled)
+        Main.list_rooms.SelectedIndex = 0
+        Assert.True(WaitFor(Function() Main.text_chat.Text.Contains("В сети!")), Main.text_chat.Text)
+    End Sub
+
+End Class
