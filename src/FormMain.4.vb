@@ -387,21 +387,9 @@ Partial Public Class FormMain
 
         ' ENC is set again from the combo box, because ReadBlock may have changed the combo text
         ' after the encoding file was read. Any other text leaves ENC unchanged.
-        st = combo_enc.Text
-        Select Case st
-            Case "UTF-8"
-                ENC = System.Text.Encoding.UTF8
-            Case "Win-1251"
-                ENC = System.Text.Encoding.GetEncoding(1251)
-        End Select
+        combo_enc_SelectedIndexChanged(combo_enc, EventArgs.Empty)
 
-        Dim tempstr As String = ""
-        If DownloadFileUTF(liclink, tempstr) Then
-            ' Bare LF line breaks become CR LF so the TextBox shows them as separate lines. The
-            ' refresh button stays visible only when the download fails.
-            text_lic.Text = tempstr.Replace(vbLf, vbNewLine)
-            Butt_licref.Visible = False
-        End If
+        RefreshLic()
 
         Dim msgtext As String = ""
         ' The message is shown only when it downloads and is not empty.
@@ -422,6 +410,26 @@ Partial Public Class FormMain
         iload = False
 
 
+    End Sub
+    Private Sub combo_enc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles combo_enc.SelectedIndexChanged
+        Select Case combo_enc.Text
+            Case "UTF-8"
+                ENC = System.Text.Encoding.UTF8
+            Case "Win-1251"
+                ENC = System.Text.Encoding.GetEncoding(1251)
+        End Select
+    End Sub
+    Private Sub RefreshLic()
+        Dim tempstr As String = ""
+        If DownloadFileUTF(liclink, tempstr) Then
+            ' Bare LF line breaks become CR LF so the TextBox shows them as separate lines. The
+            ' refresh button stays visible only when the download fails.
+            text_lic.Text = tempstr.Replace(vbLf, vbNewLine)
+            Butt_licref.Visible = False
+        End If
+    End Sub
+    Private Sub Butt_licref_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butt_licref.Click
+        RefreshLic()
     End Sub
     ''' <summary>
     ''' Shows the text of the room selected in list_rooms, then updates the status labels. The "Лог"

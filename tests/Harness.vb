@@ -151,6 +151,21 @@ Public Module Harness
         End If
     End Sub
 
+    ''' <summary>Brings the tabs that hold a control to the front, as a user does.</summary>
+    Public Sub Reveal(ByVal c As Control)
+        Do While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a button or radio button on whatever tab holds it.</summary>
+    Public Sub Press(ByVal b As ButtonBase)
+        Reveal(b)
+        If TypeOf b Is Button Then CType(b, Button).PerformClick() Else CType(b, RadioButton).PerformClick()
+    End Sub
+
     Public Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each c As Control In parent.Controls
