@@ -118,7 +118,7 @@ Partial Public Class FormMain
             m.uin = _uin
             m.msg = rez
             AddToMainBuff(m)
-        Loop Until rez.Length = 0
+        Loop Until ans.Length = 0
     End Sub
 
 #End Region

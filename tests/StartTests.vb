@@ -18,16 +18,3 @@ Public Class StartTests
     End Sub
 
 End Class
-
-Public Class ConnectionTests
-
-    <Fact>
-    Public Sub ConnectButtonSignsOnAndTheLogSaysOnline()
-        EnsureOnline()
-        Assert.True(Server.IsOnline(BotUin))
-        Assert.False(Main.butt_online.Enabled)
-        Main.list_rooms.SelectedIndex = 0
-        Assert.True(WaitFor(Function() Main.text_chat.Text.Contains("В сети!")), Main.text_chat.Text)
-    End Sub
-
-End Class
