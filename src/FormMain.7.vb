@@ -178,6 +178,10 @@ Partial Public Class FormMain
         Catch
         End Try
     End Sub
+    Private Sub butt_createvic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_createvic.Click
+        MakeVic()
+        victime = 0
+    End Sub
     Private Sub timer_sender_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timer_sender.Tick
         ' A timer interval below 1 ms is not allowed, so the field is forced to at least 1.
         If Val(text_TIMEOUT.Text) < 1 Then text_TIMEOUT.Text = "1"
