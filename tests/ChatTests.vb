@@ -504,7 +504,7 @@ Public Class ChatTests
             Main.TabControl1.SelectedTab = Main.TabPage9
             Main.rtab3.Checked = True
             Main.label_vic.Text = ""
-            Main.butt_createvic.PerformClick()
+            Press(Main.butt_createvic)
             Main.TabControl1.SelectedTab = tab
             Assert.Contains("викторина идёт", Main.label_vic.Text)
             Dim answer As String = Main.label_vic.Text.Split({"Верный ответ:"}, StringSplitOptions.None)(1).Trim()

@@ -27,12 +27,12 @@ Public Class ConnectionTests
         EnsureOnline()
         Dim fields() As TextBox = {Main.text_UIN, Main.text_PASS, Main.text_admuin}
         Dim asks() As String = {"Введите UIN чат-бота", "Введите пароль чат-бота", "Введите UIN админа"}
-        Main.butt_offline.PerformClick()
+        Press(Main.butt_offline)
         Try
             For i As Integer = 0 To 2
                 Dim was As String = fields(i).Text
                 fields(i).Text = ""
-                Main.butt_online.PerformClick()
+                Press(Main.butt_online)
                 fields(i).Text = was
                 Assert.Equal(asks(i), Shown.Last())
             Next
@@ -91,7 +91,7 @@ Public Class ConnectionTests
     Public Sub DisconnectButtonSignsOff()
         EnsureOnline()
         Try
-            Main.butt_offline.PerformClick()
+            Press(Main.butt_offline)
             Assert.True(WaitFor(Function() Not Server.IsOnline(BotUin)))
             Assert.False(Main.icq.KeepAlive)
             Assert.True(Main.butt_online.Enabled)
@@ -107,9 +107,9 @@ Public Class ConnectionTests
         Dim refusal As String = "Ошибка: UIN и пароль не совпадают, введите снова."
         Dim before As Integer = Occurrences(LogText(), refusal)
         Try
-            Main.butt_offline.PerformClick()
+            Press(Main.butt_offline)
             Main.text_PASS.Text = "wrong"
-            Main.butt_online.PerformClick()
+            Press(Main.butt_online)
             Assert.True(WaitFor(Function() Occurrences(LogText(), refusal) > before), LogText())
             Assert.False(Server.IsOnline(BotUin))
         Finally

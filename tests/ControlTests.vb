@@ -78,6 +78,7 @@ Public Class ControlTests
     <Fact>
     Public Sub InviteEditorStoresTheTextThatInvitesSend()
         EnsureOnline()
+        Dim stored As String = telmebex.userbase.ReadString("invite")
         DialogAction = Function(f)
                            CType(f, telmebex.dialog_textedit).maintext.Text = "Заходите к нам"
                            Return True
@@ -93,6 +94,7 @@ Public Class ControlTests
         Register("200021", "Inviter", "ZZINV", False)
         Ask("200021", "inv 209999")
         Assert.True(WaitFor(Function() SentTo("209999").Any(Function(m) m.StartsWith("Заходите к нам"))))
+        telmebex.userbase.WriteString("invite", stored)
     End Sub
 
     <Fact>

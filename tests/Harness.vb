@@ -94,7 +94,7 @@ Public Module Harness
         Main.text_UIN.Text = BotUin
         Main.text_PASS.Text = BotPass
         Main.text_admuin.Text = AdminUin
-        Main.butt_online.PerformClick()
+        Press(Main.butt_online)
         If Not WaitFor(Function() Main.icq.KeepAlive) Then Throw New Exception("the bot did not sign on")
     End Sub
 
