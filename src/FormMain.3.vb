@@ -89,7 +89,6 @@ Partial Public Class FormMain
         ss = Nothing
 
         ' End stops the process at once, so nothing runs after this handler.
-        Application.Exit()
         End
     End Sub
 
