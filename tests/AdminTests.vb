@@ -21,16 +21,6 @@ Public Class AdminTests
         Main.TabControl2.SelectedTab = tab2
     End Sub
 
-    ''' <summary>Opens the tabs that hold the button, as a user does, and clicks it.</summary>
-    Private Sub Click(ByVal b As Button)
-        Dim c As Control = b.Parent
-        Do Until c Is Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        Loop
-        b.PerformClick()
-    End Sub
-
     ''' <summary>Clicks a text editor's button, types text and confirms or cancels; returns the text it opened with.</summary>
     Private Function EditText(ByVal b As Button, ByVal text As String, ByVal ok As Boolean) As String
         Dim opened As String = Nothing
@@ -40,20 +30,19 @@ Public Class AdminTests
                            box.Text = text
                            Return ok
                        End Function
-        Click(b)
+        Press(b)
         Return opened
     End Function
 
     ''' <summary>
-    ''' Clicks a button that opens an InputBox and types text into it (Nothing cancels). Under Mono
-    ''' the InputBox is a plain Form, which InputAnswers does not pick up; DialogAction does.
+    ''' Clicks a button that opens an InputBox and types text into it (Nothing cancels).
     ''' </summary>
     Private Sub Answer(ByVal b As Button, ByVal text As String)
         DialogAction = Function(f)
                            FindAll(Of TextBox)(f).First().Text = text
                            Return text IsNot Nothing
                        End Function
-        Click(b)
+        Press(b)
     End Sub
 
     Private Function FillCommand(ByVal cmd As String, ByVal path As String, ByVal ok As Boolean) As Func(Of Form, Boolean)
@@ -67,8 +56,8 @@ Public Class AdminTests
     End Function
 
     Private Sub Reconnect()
-        Click(Main.butt_offline)
-        Click(Main.butt_online)
+        Press(Main.butt_offline)
+        Press(Main.butt_online)
         Assert.True(WaitFor(Function() Main.icq.KeepAlive))
     End Sub
 
@@ -80,10 +69,10 @@ Public Class AdminTests
         Dim cmds As ListBox = Main.list_user_commands
         Dim count As Integer = cmds.Items.Count
         DialogAction = FillCommand("faq600", fileA, False)
-        Click(Main.butt_add_uesercmd)
+        Press(Main.butt_add_uesercmd)
         Assert.Equal(count, cmds.Items.Count)
         DialogAction = FillCommand("faq600", fileA, True)
-        Click(Main.butt_add_uesercmd)
+        Press(Main.butt_add_uesercmd)
         Assert.Contains("faq600", cmds.Items.Cast(Of String))
         Assert.StartsWith("первый файл 600", Ask("600001", "FAQ600"))
 
@@ -96,13 +85,13 @@ Public Class AdminTests
                            d.text_usr_cmd_path.Text = fileB
                            Return True
                        End Function
-        Click(Main.butt_mod_uesercmd)
+        Press(Main.butt_mod_uesercmd)
         Assert.Equal("faq600|Отправить текст|" & fileA, opened)
         Assert.DoesNotContain("faq600", cmds.Items.Cast(Of String))
         Assert.StartsWith("второй файл 600", Ask("600001", "faq601"))
 
         cmds.SelectedItem = "faq601"
-        Click(Main.butt_del_uesercmd)
+        Press(Main.butt_del_uesercmd)
         Assert.Equal(count, cmds.Items.Count)
         Assert.DoesNotContain("файл 600", Ask("600001", "faq601"))
     End Sub
@@ -124,7 +113,7 @@ Public Class AdminTests
         Assert.Contains("[Холл600]:", Ask("600002", "users"))
 
         saved.SelectedItem = "Холл600"
-        Click(Main.butt_delroom)
+        Press(Main.butt_delroom)
         Assert.DoesNotContain("Холл600", saved.Items.Cast(Of String))
         Reconnect()
         Assert.DoesNotContain("[Холл600]:", Ask("600002", "users"))
@@ -192,7 +181,7 @@ Public Class AdminTests
         Assert.StartsWith(Main.TextBox95.Text, Ask("600004", "ivote " & n))
         Assert.Contains("может600 - 1", Main.text_votesres.Text)
         Assert.StartsWith(Main.TextBox96.Text, Ask("600004", "ivote " & n))
-        Click(Main.butt_cleanvote)
+        Press(Main.butt_cleanvote)
         Assert.Contains("может600 - 0", Main.text_votesres.Text)
         Assert.StartsWith(Main.TextBox95.Text, Ask("600004", "ivote " & n))
         Assert.Contains("может600 - 1", Main.text_votesres.Text)
@@ -204,10 +193,10 @@ Public Class AdminTests
         Main.check_voteson.Checked = voteson
 
         votes.SelectedItem = "да600"
-        Click(Main.butt_delvote)
+        Press(Main.butt_delvote)
         Assert.Contains(vbNewLine & "может600 - 1", vbNewLine & Main.text_votesres.Text)
         votes.SelectedItem = "может600"
-        Click(Main.butt_delvote)
+        Press(Main.butt_delvote)
         Assert.DoesNotContain("600", Main.text_votesres.Text)
         If front IsNot Nothing Then front.Checked = True
     End Sub
@@ -251,7 +240,7 @@ Public Class AdminTests
 
     <Fact>
     Public Sub HideToTrayAndAClickOnTheIconBringsTheWindowBack()
-        Click(Main.butt_hideontray)
+        Press(Main.butt_hideontray)
         Assert.False(Main.Visible)
         Assert.True(Main.nic.Visible)
         Pump(500)

@@ -22,10 +22,7 @@ Public Module Harness
     ''' <summary>Texts of the message boxes that were closed, newest last.</summary>
     Public ReadOnly Shown As New List(Of String)
 
-    ''' <summary>What the next InputBox gets typed into it; Nothing cancels it.</summary>
-    Public InputAnswers As New Queue(Of String)
-
-    ''' <summary>The next custom dialog to fill and confirm or cancel.</summary>
+    ''' <summary>The next modal dialog (an InputBox too) to fill and confirm or cancel.</summary>
     Public DialogAction As Func(Of Form, Boolean)
 
     Private WithEvents closer As System.Windows.Forms.Timer
@@ -124,12 +121,6 @@ Public Module Harness
                 Dim field As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Shown.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
                 ClickButton(f, True)
-            ElseIf f.GetType.Assembly Is GetType(Microsoft.VisualBasic.Interaction).Assembly Then
-                Dim answer As String = If(InputAnswers.Count > 0, InputAnswers.Dequeue(), Nothing)
-                If answer IsNot Nothing Then
-                    FindAll(Of TextBox)(f).First().Text = answer
-                End If
-                ClickButton(f, answer IsNot Nothing)
             ElseIf DialogAction IsNot Nothing AndAlso f.Modal Then
                 Dim act As Func(Of Form, Boolean) = DialogAction
                 DialogAction = Nothing
