@@ -38,7 +38,7 @@ Public Class IBK_BASE_ENIGE
 
     'Заполняет поле новой строки после INSERT
     Sub MODIFY(ByVal name As String, ByVal value As Object)
-        rs.Fields(name).Value = value
+        SETVALUE(name, value)
     End Sub
 
     Sub INSERT()

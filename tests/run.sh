@@ -12,8 +12,7 @@ if [ -n "$need" ]; then
 fi
 grep -q "login.icq.com" /etc/hosts || echo "127.0.0.1 login.icq.com" >> /etc/hosts
 dotnet build tests/telmebex.Tests.vbproj -c Release -o tests/bin/out -nologo -v q || exit 1
-runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472 -maxdepth 0)
-cp -r "$runner"/. tests/bin/out/
+cp -r ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/. tests/bin/out/
 cd tests/bin/out
 rm -f base.mdb chatlog.txt
 export MONO_IOMAP=all
