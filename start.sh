@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Starts the stand-in OSCAR server with the bot's account, then the program.
+# Starts the program, then the stand-in OSCAR server with the bot's account.
 # Usage: bash start.sh [UIN:password ...] [-- program argument, e.g. start]
 set -u
 cd "$(dirname "$0")"

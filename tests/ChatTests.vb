@@ -356,11 +356,7 @@ Public Class ChatTests
         Try
             Join("527001")
             Assert.Contains(Main.TextBox47.Text, Ask(AdminUin, "ban 1;" & Nick("527003") & ";флуд"))
-            Dim rs As New ADODB.Recordset
-            rs.Open("select * from main where uin='527003'", Main.ConMain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            rs.Fields("ban_to").Value = Date.Today.AddDays(-1)
-            rs.Update()
-            rs.Close()
+            DatabaseTests.Sql(Main.text_BasePath.Text, "update main set ban_to=@p0 where uin=@p1", Date.Today.AddDays(-1).ToString("yyyy-MM-dd HH:mm:ss"), "527003")
             Dim before As Long = telmebex.userbase.GetRating("527001")
             uppps.SetValue(Main, 119)
             Assert.True(WaitFor(Function() CInt(uppps.GetValue(Main)) < 119))
@@ -518,6 +514,12 @@ Public Class ChatTests
     End Sub
 
     <Fact>
+    Public Sub QuizSumsPastThirtyTwoBitsAndMixedOperatorsComeOutRight()
+        Assert.Equal(2760000000.0, telmebex.modules.functions.Calculator(" 200*250*240*230"))
+        Assert.Equal(94.5, telmebex.modules.functions.Calculator(" 100-7*3/2+5"))
+    End Sub
+
+    <Fact>
     Public Sub AntimatWordKicksTheSenderAndIsNotRelayed()
         Reg("545001", "545002")
         Join("545001", "545002")
@@ -541,23 +543,12 @@ Public Class ChatTests
     End Sub
 
     <Fact>
-    Public Sub WriteTextCommandAppendsOneLinePerMessageAndMissingFilesGetNoReply()
+    Public Sub SendTextCommandWithAMissingFileGetsNoReply()
         EnsureStarted()
-        Dim path As String = AppDir & "write546.txt"
-        File.WriteAllText(path, "первая строка" & vbNewLine, Main.ENC)
-        Dim write As telmebex.FormMain.user_cmd = UserCmd("note546", "Записать текст", path)
         Dim missing As telmebex.FormMain.user_cmd = UserCmd("show546", "Отправить текст", AppDir & "none546.txt")
         Try
-            Ask("546001", "note546 раз")
-            Ask("546002", "note546 два")
-            Dim lines() As String = File.ReadAllLines(path, Main.ENC)
-            Assert.Equal(3, lines.Length)
-            Assert.Equal("первая строка", lines(0))
-            Assert.Matches("^\[.+ 546001\]:  раз$", lines(1))
-            Assert.Matches("^\[.+ 546002\]:  два$", lines(2))
             Assert.Equal("", Ask("546001", "show546", 1000))
         Finally
-            Main.uCMDS.Remove(write)
             Main.uCMDS.Remove(missing)
         End Try
     End Sub

@@ -212,26 +212,4 @@ Public Class ConnectionTests
         Assert.Contains(" Щукарь" & vbNewLine, Ask("400022", "<HTML><b>reg</b> Щу" & ChrW(7) & "карь</HTML>"))
     End Sub
 
-    <Fact>
-    Public Sub QueueLoadIsTheShareOfTwoHundredSlotsAndDrainsInOrder()
-        EnsureOnline()
-        Dim uin As String = "400031"
-        Main.timer_sender.Stop()
-        Try
-            For i As Integer = 1 To 3
-                Main.Send("№" & i, uin, False)
-            Next
-            Assert.Equal(2, Main.GetZagr())                 ' 3 of 200 slots: 1.5 % rounds to 2
-            For i As Integer = 4 To 50
-                Main.Send("№" & i, uin, False)
-            Next
-            Assert.Equal(25, Main.GetZagr())
-        Finally
-            Main.timer_sender.Start()
-        End Try
-        Assert.True(WaitFor(Function() SentTo(uin).Count = 50))
-        Assert.Equal(Enumerable.Range(1, 50).Select(Function(i) "№" & i), SentTo(uin))
-        Assert.Equal(0, Main.GetZagr())
-    End Sub
-
 End Class

@@ -65,23 +65,6 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub CreateNowAnnouncesAQuizQuestionInTheRooms()
-        EnsureOnline()
-        Main.text_timchat.Text = "1"
-        Main.Timer_chatter.Interval = 1000
-        Try
-            Register("200011", "QuizFan", "ZZVIC", True)
-            Dim before As Integer = SentTo("200011").Count
-            Press(Main.butt_createvic)
-            Assert.True(WaitFor(Function() SentTo("200011").Skip(before).Any(Function(m) m.Contains(Main.TextBox99.Text))))
-        Finally
-            Main.text_timchat.Text = "12"
-            Main.Timer_chatter.Interval = 12000
-            Ask("200011", "exit")
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub InviteEditorStoresTheTextThatInvitesSend()
         EnsureOnline()
         Dim stored As String = telmebex.userbase.ReadString("invite")

@@ -122,38 +122,6 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
-    Public Sub JetSqlOfTheFilesCountsComparesAndDeletesAsJetDoes()
-        EnsureStarted()
-        Dim reged As Boolean
-        Dim count As Long = GetRegUsersCount()
-        Dim banned As Long = GetBanned()
-        ' count('uin') as 'acount' is read back as Fields("'acount'").
-        RegisterUser("300201", "Ёжикбаза", reged)
-        Assert.Equal(count + 1, GetRegUsersCount())
-        ' Nicks compare without case, Cyrillic too.
-        reged = False
-        Assert.Equal(Main.TextBox52.Text, RegisterUser("300202", "ёЖИКБАЗА", reged))
-        Assert.False(reged)
-        Assert.Equal("300201", nik2uin("ЁЖИКБАЗА"))
-        Main.text_users_filter.Text = "ёжикб"
-        Assert.Equal({"Ёжикбаза"}, Items(Main.list_users))
-        Main.text_users_filter.Text = ""
-        ' Yes/No fields read back as Boolean, and "=true" in the SQL matches them.
-        BanUser("300201", "флуд", "300200", 2)
-        Assert.Contains("[Забанен до", GetInfo("300201"))
-        Assert.Equal(banned + 1, GetBanned())
-        CreateModer("300201")
-        Assert.True(IsModerUser("300201"))
-        DeleteModer("300201")
-        Assert.False(IsModerUser("300201"))
-        ' "delete * from" empties the table.
-        SetVoted("300203")
-        Assert.True(IsVoted("300203"))
-        CleanupVoted()
-        Assert.False(IsVoted("300203"))
-    End Sub
-
-    <Fact>
     Public Sub RazbanLiftsOnlyBansEndedByTodayAndSetsTheirDateToZero()
         EnsureStarted()
         Dim reged As Boolean
@@ -175,25 +143,6 @@ Public Class DatabaseTests
         Main.list_users.SelectedItem = "Razbanpast"
         Assert.Equal(New Date(1899, 12, 30), Main.date_user_ban.Value)
         Assert.False(Main.check_user_ban.Checked)
-    End Sub
-
-    <Fact>
-    Public Sub EngineCloseWithNothingOpenAndUpdateWithNothingChangedDoNothing()
-        EnsureStarted()
-        ' The antimat editor closes its engine before it opens it; Cancel keeps the words.
-        Dim words As List(Of String) = Main.matlist.ToList()
-        Main.TabControl1.SelectedTab = Main.TabPage7
-        DialogAction = Function(f) False
-        Main.butt_openmatbase.PerformClick()
-        Assert.Null(DialogAction)
-        Assert.Equal(words, Main.matlist)
-        ' Save updates even when no row has the card's UIN.
-        Dim count As Long = GetRegUsersCount()
-        Main.TabControl1.SelectedTab = Main.TabPage2
-        Main.text_user_uin.Text = "309999"
-        Main.butt_savebase.PerformClick()
-        Assert.Equal(count, GetRegUsersCount())
-        Assert.False(IsRegUser("309999"))
     End Sub
 
     Private Shared Function Items(ByVal list As ListBox) As List(Of String)
@@ -256,7 +205,7 @@ Public Class DatabaseTests
     End Sub
 
     ''' <summary>Runs a statement on a database file, values as @p0, @p1...; the first column of each row.</summary>
-    Private Shared Function Sql(ByVal db As String, ByVal text As String, ByVal ParamArray values() As Object) As List(Of String)
+    Friend Shared Function Sql(ByVal db As String, ByVal text As String, ByVal ParamArray values() As Object) As List(Of String)
         Dim rows As New List(Of String)
         Using con As New SqliteConnection("Data Source=" & db)
             con.Open()

@@ -62,22 +62,15 @@ Public Module Harness
     Public Const AdminUin As String = "100009"
     Private srv As OscarServer.Server
 
-    ''' <summary>The stand-in server, on the port OSCAR_PORT names (5190 when unset).</summary>
+    ''' <summary>The stand-in server, on port 5190.</summary>
     Public ReadOnly Property Server As OscarServer.Server
         Get
             If srv Is Nothing Then
-                srv = New OscarServer.Server(ServerPort)
+                srv = New OscarServer.Server()
                 srv.AddAccount(BotUin, BotPass)
                 srv.Start()
             End If
             Return srv
-        End Get
-    End Property
-
-    Public ReadOnly Property ServerPort As Integer
-        Get
-            Dim p As String = Environment.GetEnvironmentVariable("OSCAR_PORT")
-            Return If(String.IsNullOrEmpty(p), 5190, CInt(p))
         End Get
     End Property
 
@@ -87,7 +80,6 @@ Public Module Harness
         Dim s As OscarServer.Server = Server
         Main.text_TIMEOUT.Text = "20"
         If Main.icq.KeepAlive Then Return
-        Main.icq.Port = ServerPort
         Main.text_UIN.Text = BotUin
         Main.text_PASS.Text = BotPass
         Main.text_admuin.Text = AdminUin

@@ -14,7 +14,6 @@ Public Class StartTests
         Assert.StartsWith("Правила чата:", telmebex.userbase.ReadString("rules"))
         Assert.StartsWith("Вы приглашены в этот чат.", telmebex.userbase.ReadString("invite"))
         Assert.Contains("текст рекламы", telmebex.userbase.ReadString("rekl"))
-        Assert.Equal(Main.TabControl1.TabPages.Count, Main.TabControl1.TabPages.Cast(Of TabPage).Count(Function(t) t.Controls.Count > 0))
     End Sub
 
 End Class

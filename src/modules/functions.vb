@@ -10,7 +10,8 @@ Namespace modules
         ''' Works out the quiz expression: numbers joined by + - * / with the usual precedence.
         ''' </summary>
         Function Calculator(ByVal expr As String) As Double
-            Return CDbl(New DataTable().Compute(expr, ""))
+            ' Each number is made a Double first: whole numbers alone would be worked out in 32 bits.
+            Return CDbl(New DataTable().Compute(Regex.Replace(expr, "\d+(\.\d+)?", "Convert($0, 'System.Double')"), ""))
         End Function
 
         ''' <summary>

@@ -38,9 +38,7 @@ Public Class Server
     Private ReadOnly online As New Dictionary(Of String, Session)
     Private ReadOnly statuses As New Dictionary(Of String, UInteger)
     Private ReadOnly sent As New List(Of SentMessage)
-    Private ReadOnly sessions As New List(Of Session)
     Private ReadOnly rnd As New Random
-    Private listener As TcpListener
 
     Private Class Session
         Public Client As TcpClient
@@ -48,7 +46,6 @@ Public Class Server
         Public Sequence As Integer = 1
         Public AuthKey As String
         Public Uin As String
-        Public Online As Boolean
         Public ReadOnly WriteLock As New Object
     End Class
 
@@ -68,24 +65,12 @@ Public Class Server
     End Sub
 
     Public Sub Start()
-        listener = New TcpListener(IPAddress.Loopback, Port)
+        Dim listener As New TcpListener(IPAddress.Loopback, Port)
         listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         listener.Start()
         Dim acceptor As New Thread(AddressOf AcceptLoop)
         acceptor.IsBackground = True
         acceptor.Start(listener)
-    End Sub
-
-    Public Sub [Stop]()
-        If listener IsNot Nothing Then listener.Stop()
-        listener = Nothing
-        Dim all() As Session
-        SyncLock gate
-            all = sessions.ToArray
-        End SyncLock
-        For Each s In all
-            s.Client.Close()
-        Next
     End Sub
 
     ''' <summary>Sends text to toUin as a 04/07 message from fromUin; False when toUin is not signed on.</summary>
@@ -144,9 +129,6 @@ Public Class Server
                 Exit Do
             End Try
             s.Stream = s.Client.GetStream
-            SyncLock gate
-                sessions.Add(s)
-            End SyncLock
             Dim worker As New Thread(AddressOf Serve)
             worker.IsBackground = True
             worker.Start(s)
@@ -178,7 +160,6 @@ Public Class Server
         End Try
         s.Client.Close()
         SyncLock gate
-            sessions.Remove(s)
             If s.Uin IsNot Nothing AndAlso online.ContainsKey(s.Uin) AndAlso online(s.Uin) Is s Then online.Remove(s.Uin)
         End SyncLock
     End Sub
@@ -242,7 +223,6 @@ Public Class Server
             Next
         ElseIf family = 1 And subtype = 2 Then                      '' client ready
             SyncLock gate
-                s.Online = True
                 online(s.Uin) = s
             End SyncLock
             SendSnac(s, &HB, 2, 0, New Byte() {0, &H3C})
