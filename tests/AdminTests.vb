@@ -21,19 +21,6 @@ Public Class AdminTests
         Main.TabControl2.SelectedTab = tab2
     End Sub
 
-    ''' <summary>Clicks a text editor's button, types text and confirms or cancels; returns the text it opened with.</summary>
-    Private Function EditText(ByVal b As Button, ByVal text As String, ByVal ok As Boolean) As String
-        Dim opened As String = Nothing
-        DialogAction = Function(f)
-                           Dim box As TextBox = CType(f, telmebex.dialog_textedit).maintext
-                           opened = box.Text
-                           box.Text = text
-                           Return ok
-                       End Function
-        Press(b)
-        Return opened
-    End Function
-
     ''' <summary>
     ''' Clicks a button that opens an InputBox and types text into it (Nothing cancels).
     ''' </summary>
@@ -143,15 +130,7 @@ Public Class AdminTests
 
         Dim words As String = EditText(Main.butt_openmatbase, " мат600а,мат600б ", True)
         Assert.Equal({"мат600а", "мат600б"}, Main.matlist)
-        Dim table As New List(Of String)
-        Dim rs As New ADODB.Recordset
-        rs.Open("select cenzword from cenz_base", Main.ConMain)
-        Do Until rs.EOF
-            table.Add(Trim(rs.Fields("cenzword").Value))
-            rs.MoveNext()
-        Loop
-        rs.Close()
-        Assert.Equal({"мат600а", "мат600б"}, table)
+        Assert.Equal({"мат600а", "мат600б"}, DatabaseTests.Sql(Main.text_BasePath.Text, "select cenzword from cenz_base order by rowid"))
         Assert.Equal("мат600а, мат600б", EditText(Main.butt_openmatbase, "", False))
         Assert.Equal(2, Main.matlist.Count)
         EditText(Main.butt_openmatbase, words, True)

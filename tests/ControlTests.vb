@@ -68,17 +68,9 @@ Public Class ControlTests
     Public Sub InviteEditorStoresTheTextThatInvitesSend()
         EnsureOnline()
         Dim stored As String = telmebex.userbase.ReadString("invite")
-        DialogAction = Function(f)
-                           CType(f, telmebex.dialog_textedit).maintext.Text = "Заходите к нам"
-                           Return True
-                       End Function
-        Press(Main.butt_openinvite)
+        EditText(Main.butt_openinvite, "Заходите к нам", True)
         Assert.Equal("Заходите к нам", telmebex.userbase.ReadString("invite"))
-        DialogAction = Function(f)
-                           CType(f, telmebex.dialog_textedit).maintext.Text = "не сохранять"
-                           Return False
-                       End Function
-        Press(Main.butt_openinvite)
+        EditText(Main.butt_openinvite, "не сохранять", False)
         Assert.Equal("Заходите к нам", telmebex.userbase.ReadString("invite"))
         Register("200021", "Inviter", "ZZINV", False)
         Ask("200021", "inv 209999")

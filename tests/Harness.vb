@@ -149,6 +149,19 @@ Public Module Harness
         If TypeOf b Is Button Then CType(b, Button).PerformClick() Else CType(b, RadioButton).PerformClick()
     End Sub
 
+    ''' <summary>Clicks a text editor's button, types text and confirms or cancels; returns the text it opened with.</summary>
+    Public Function EditText(ByVal b As Button, ByVal text As String, ByVal ok As Boolean) As String
+        Dim opened As String = Nothing
+        DialogAction = Function(f)
+                           Dim box As TextBox = CType(f, telmebex.dialog_textedit).maintext
+                           opened = box.Text
+                           box.Text = text
+                           Return ok
+                       End Function
+        Press(b)
+        Return opened
+    End Function
+
     Public Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each c As Control In parent.Controls
