@@ -8,6 +8,8 @@ Namespace Global.Messaging.f
         Private client As System.Net.Sockets.TcpClient
         Private stream As System.Net.Sockets.NetworkStream
         Private linkUp As Boolean
+        '' One DataReceived at a time over every link: SignOnClient's handler is not written to run twice at once.
+        Private Shared ReadOnly received As New Object
 
         '' False once the link is closed here or dropped by the other side.
         Public ReadOnly Property Connected() As Boolean
@@ -32,7 +34,9 @@ Namespace Global.Messaging.f
                 Do
                     Dim count As Integer = stream.Read(buffer, 0, buffer.Length)
                     If count = 0 Then Exit Do
-                    RaiseEvent DataReceived(buffer, count)
+                    SyncLock received
+                        RaiseEvent DataReceived(buffer, count)
+                    End SyncLock
                 Loop
             Catch
             End Try
