@@ -64,17 +64,19 @@ Partial Public Class FormMain
             check_vkill.Checked = Not (Val(sr.ReadLine) = 0)
             sr.Close()
             fs.Close()
-            ' The move happens before settings.cfg is deleted. If the move throws, the old file
-            ' stays in place and the conversion runs again on the next start.
-            System.IO.File.Move(text_BasePath.Text, AppPath & "base.mdb")
-            Me.Activate()
-            MsgBox("Файл базы был перемещён под именем base.mdb в папку с программой.", vbInformation, "Информация")
+            ' The old database is moved only when it exists and no base.mdb is there yet; an
+            ' existing base.mdb is kept and takes the settings.
+            If System.IO.File.Exists(text_BasePath.Text) And Not System.IO.File.Exists(AppPath & "base.mdb") Then
+                System.IO.File.Move(text_BasePath.Text, AppPath & "base.mdb")
+                Me.Activate()
+                MsgBox("Файл базы был перемещён под именем base.mdb в папку с программой.", vbInformation, "Информация")
+            End If
             text_BasePath.Text = AppPath & "base.mdb"
             System.IO.File.Delete(AppPath & "settings\settings.cfg")
         End If
-        ' Writes the bundled empty database only when no path came from the old settings and
-        ' base.mdb is missing. An existing base.mdb is never overwritten.
-        If text_BasePath.Text = "" And (Not (System.IO.File.Exists(AppPath & "base.mdb"))) Then
+        ' Writes the bundled empty database only when base.mdb is missing, also when the old
+        ' settings named no database to move. An existing base.mdb is never overwritten.
+        If (Not (System.IO.File.Exists(AppPath & "base.mdb"))) Then
             System.IO.File.WriteAllBytes(AppPath & "base.mdb", My.Resources.usersdump)
             Me.Activate()
             MsgBox("Файл базы base.mdb установлен в дирректорию с программой.", vbInformation, "Информация")

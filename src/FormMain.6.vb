@@ -165,8 +165,9 @@ Partial Public Class FormMain
                     End If
                 End If
                 Dim room_id As Integer = GetRoomId(rn)
-                ' An unknown room name falls back to the sender's current room.
-                If room_id = -1 Then room_id = users(GetUserId(uin)).room_id
+                ' An unknown room name falls back to the sender's current room; for a sender not
+                ' in the chat it finds no one.
+                If room_id = -1 And GetUserId(uin) <> -1 Then room_id = users(GetUserId(uin)).room_id
                 msg = ""
                 For i = 0 To users.Count - 1
                     If users(i).room_id = room_id Then

@@ -39,11 +39,11 @@ Partial Public Class FormMain
             'find the first msg in his room whose id is not less than the user.LastMsgID
             For tless = 0 To chsiz
                 ' Scans the room buffer, slots 0 to chsiz, for the first entry whose id is at
-                ' least the user's LastMsgID, and starts sending from the slot after it, since
-                ' that entry was already delivered. If no entry matches, k stays 0 and the whole
-                ' buffer is sent.
+                ' least the user's LastMsgID, and starts sending from the slot after it when its
+                ' id is LastMsgID, since that entry was already delivered, else from that slot.
+                ' If no entry matches, k stays 0 and the whole buffer is sent.
                 If Me.rooms(users(counter).room_id).buff(tless).id >= users(counter).LastMsgID Then
-                    k = tless + 1
+                    k = IIf(Me.rooms(users(counter).room_id).buff(tless).id = users(counter).LastMsgID, tless + 1, tless)
                     Exit For
                 End If
             Next

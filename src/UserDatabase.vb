@@ -10,8 +10,8 @@ Friend Module UserDatabase
 
 'функция возвращает ник по уин
     Public Function GetNickByUin(ByVal f_uin As String) As String
-        ' With Resume Next and the empty EOF branch, an unknown uin returns Nothing instead of
-        ' raising.
+        ' With Resume Next and the EOF branch that only closes, an unknown uin returns Nothing
+        ' instead of raising.
         On Error Resume Next
         ' The uin "1" is reserved for the server and is answered without a query; RegisterUser and
         ' RenameUser refuse the nick SERVER in any case.
@@ -19,6 +19,7 @@ Friend Module UserDatabase
         Dim rs As New ADODB.Recordset
         rs.Open("select nick from main where uin='" & SqlQuote(f_uin) & "'", ChatForm.DbConnection)
         If rs.EOF = True Then
+            rs.Close()
         Else
             GetNickByUin = rs.Fields("nick").Value
             rs.Close()
@@ -32,6 +33,7 @@ Friend Module UserDatabase
         SanitizeText(f_nik)
         rs.Open("select uin from main where nick='" & SqlQuote(f_nik) & "'", ChatForm.DbConnection)
         If rs.EOF = True Then
+            rs.Close()
         Else
             GetUinByNick = rs.Fields("uin").Value
             rs.Close()
@@ -307,6 +309,7 @@ Friend Module UserDatabase
         rs.Open("select * from main where uin='" & SqlQuote(f_uin) & "'", ChatForm.DbConnection, 2, 3)
         rs.Fields("moder").Value = True
         rs.Update()
+        rs.Close()
     End Sub
     Public Sub GrantModeratorAndClose(ByVal f_uin As String)
         Dim rs As New ADODB.Recordset
@@ -337,9 +340,8 @@ Friend Module UserDatabase
     Public Sub ExpireBans()
         Dim rs As New ADODB.Recordset
         Dim date1 As String
-        ' Dots in the local short date become slashes so the value fits between the # date
-        ' delimiters.
-        date1 = Date.Now.Date.ToShortDateString()
+        ' The date is written month first, as the # date delimiters read it; dots become slashes.
+        date1 = Date.Now.Date.ToString("MM.dd.yyyy", Globalization.CultureInfo.InvariantCulture)
         date1 = date1.Replace(".", "/")
         ' The compare is against today's midnight, so a ban ending at 15:00 today still matches
         ' neither branch and is lifted on the first run of the next day.
@@ -436,8 +438,8 @@ Friend Module UserDatabase
         SaveString("weapon.help", txt)
         ChatForm.DbConnection.Execute("CREATE TABLE arm (ID Numeric NOT NULL PRIMARY KEY, uin Character(9) NULL, arm Character(50) NULL, armcount Numeric NULL)")
         ChatForm.DbConnection.Execute("CREATE TABLE stata24 (uin Character(9) NOT NULL PRIMARY KEY, loged Numeric NOT NULL)")
-        ' The unique index allows no two rows in stata24 with the same loged value.
-        ChatForm.DbConnection.Execute("CREATE UNIQUE INDEX loged ON stata24 (loged asc)")
+        ' The index on loged allows any number of rows with the same value.
+        ChatForm.DbConnection.Execute("CREATE INDEX loged ON stata24 (loged asc)")
         ' Written last, so the version reads 3 only after every statement above succeeded.
         SaveSetting("version", 3)
     End Sub

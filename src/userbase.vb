@@ -8,7 +8,7 @@ Module userbase
         If f_uin = "1" Then uin2nik = "SERVER" : Exit Function
         rs = New ADODB.Recordset
         rs.Open("select nick from main where uin='" & SqlStr(f_uin) & "'", FormMain.ConMain)
-        If rs.EOF Then Exit Function
+        If rs.EOF Then rs.Close() : Exit Function
         uin2nik = CStr(rs.Fields("nick").Value)
         rs.Close()
         rs = Nothing
@@ -18,7 +18,7 @@ Module userbase
         Dim rs As New ADODB.Recordset
         AntiINj(f_nik)
         rs.Open("select uin from main where nick='" & f_nik & "'", FormMain.ConMain)
-        If rs.EOF Then Exit Function
+        If rs.EOF Then rs.Close() : Exit Function
         nik2uin = CStr(rs.Fields("uin").Value)
         rs.Close()
         rs = Nothing
@@ -260,6 +260,7 @@ Module userbase
         rs.Open("select * from main where uin='" & SqlStr(f_uin) & "'", FormMain.ConMain, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         rs.Fields("moder").Value = True
         rs.Update()
+        rs.Close()
     End Sub
 
     Sub DeleteModer(ByVal f_uin As String)

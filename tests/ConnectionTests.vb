@@ -23,6 +23,30 @@ Public Class ConnectionTests
     End Sub
 
     <Fact>
+    Public Sub AFrameWhoseHeaderComesInTwoReadsIsTakenWhole()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim client As New Messaging.SignOnClient With {.Host = "localhost", .Port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port, .Uin = "400003"}
+        Dim failed As String = Nothing
+        AddHandler client.Failed, Sub(d) failed = d
+        client.Connect(Messaging.SignOnClient.UserStatus.Online)
+        Using server As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+            Dim stream As Net.Sockets.NetworkStream = server.GetStream()
+            ' The server's hello, its six-byte header cut after three bytes.
+            stream.Write({&H2A, 1, 0}, 0, 3)
+            Threading.Thread.Sleep(300)
+            stream.Write({1, 0, 4, 0, 0, 0, 1}, 0, 7)
+            Dim reply(1) As Byte
+            stream.ReadTimeout = 5000
+            stream.Read(reply, 0, 2)
+            Assert.Equal({&H2A, 1}, reply)
+            Assert.Null(failed)
+            client.DisConnect()
+        End Using
+        listener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub ConnectButtonAsksForEachEmptyField()
         EnsureOnline()
         Dim fields() As TextBox = {Main.text_UIN, Main.text_PASS, Main.text_admuin}

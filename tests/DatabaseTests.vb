@@ -53,6 +53,15 @@ Public Class DatabaseTests
         Assert.Equal({"реклама", "правила", "отзывы", "справка"},
                      {"rekl", "rules", "support", "help"}.Select(Function(n) Sql(db, "select txt from strings where name=@p0", n).Single()))
         Directory.Delete(dir, True)
+        ' Beside a base.mdb that is already there, the old database is not moved and the settings go into base.mdb.
+        dir = NewProgramDir()
+        File.WriteAllBytes(dir & "old.mdb", telmebex.My.Resources.usersdump)
+        File.WriteAllBytes(dir & "base.mdb", telmebex.My.Resources.usersdump)
+        File.WriteAllText(dir & "settings/settings.cfg", Lines("300003", "", "300004", "7", "", "", "9", "11", "Занят", "1500", dir & "old.mdb"))
+        RunProgram(dir)
+        Assert.False(File.Exists(dir & "settings/settings.cfg"))
+        Assert.Equal("300003", Setting(dir & "base.mdb", "text_UIN"))
+        Directory.Delete(dir, True)
     End Sub
 
     <Fact>

@@ -1182,7 +1182,7 @@ Partial Public Class SignOnClient
             flapcash.AddRange(flap_packatge)
 
             While True '' Проверяем размер собранного буфера.
-                If flapcash.Count = 0 Then Exit Sub
+                If flapcash.Count < 6 Then Exit Sub
                 Dim frameLength As UShort = ReadUInt16(flapcash.ToArray, 4)
                 If (frameLength + 6 > flapcash.Count) Then Exit Sub
                 ReDim flap_packatge(0 To frameLength + 6 - 1)
