@@ -1,4 +1,4 @@
-Namespace Global.Messaging.d
+Namespace Global.Messaging
     ''' <summary>
     ''' Cleans the text of an incoming message.
     ''' </summary>

@@ -190,7 +190,7 @@ Partial Public Class SignOnClient
     Private tlv_func As Tlv
     Private flapcash As List(Of Byte) = New List(Of Byte)
 
-    Private WithEvents cli As f.TcpTransport
+    Private WithEvents cli As TcpTransport
     Private SL As Boolean
 
     Private Function GetCapability(ByVal capa As Capability) As Byte()
@@ -1165,7 +1165,7 @@ Partial Public Class SignOnClient
             StatusText = "Подключаемся"
             flapStatus = status
 
-            cli = New f.TcpTransport
+            cli = New TcpTransport
             cli.Connect(Host, Port)
         Catch ex As Exception
             RaiseEvent Failed("Ошибка подключения: " & ex.Message)
@@ -1232,7 +1232,7 @@ Partial Public Class SignOnClient
                             StatusText = "Подключение к выделенному серверу"
                             CloseConnection()                      '' Отключаем сокет.
                             cli = Nothing
-                            cli = New f.TcpTransport
+                            cli = New TcpTransport
                             cli.Connect(chunk(0), Int(chunk(1)))
                         End If
                     Next
@@ -1329,8 +1329,8 @@ Partial Public Class SignOnClient
 
                                         str = str.Replace(Chr(0), "")
                                         If Len(str) = 0 Then Exit Sub
-                                        d.InputFilter.Sanitize(str)
-                                        If LCase(Left(str, 6)) = "<html>" Then d.InputFilter.StripHtml(str)
+                                        InputFilter.Sanitize(str)
+                                        If LCase(Left(str, 6)) = "<html>" Then InputFilter.StripHtml(str)
                                         RaiseEvent MessageReceived(senderUin, str)
                                     End If
                                 Next
@@ -1371,9 +1371,9 @@ Partial Public Class SignOnClient
                                                     Dim msg As String = utf16be.GetString(_tlv.TlvValue, 53, poslen - 1)
                                                     msg = msg.Replace(Chr(0), "")
                                                     If (Len(msg) = 0) Then Exit Sub
-                                                    d.InputFilter.Sanitize(msg)
+                                                    InputFilter.Sanitize(msg)
                                                     If (LCase(Left(msg, 6)) = "<html>") Then
-                                                        d.InputFilter.StripHtml(msg)
+                                                        InputFilter.StripHtml(msg)
                                                     End If
                                                     RaiseEvent MessageReceived(senderUin, msg)
                                                 End If

@@ -1,4 +1,4 @@
-Namespace Global.Messaging.f
+Namespace Global.Messaging
     ''' <summary>
     ''' TCP link of SignOnClient: data read on a background thread comes out through DataReceived.
     ''' </summary>
