@@ -1,6 +1,4 @@
 Imports ADODB
-Imports vbicq
-Imports vbicq4
 Imports system.Runtime.InteropServices.Marshal
 Imports System.Net.Sockets
 Imports System.Security.Cryptography
@@ -16,10 +14,6 @@ Partial Public Class FormMain
     ''' The path ends in a backslash, so a bare file name can be appended to it directly.
     ''' </summary>
     Public Shared AppPath As String = Application.StartupPath + "\"
-
-#Region "icq"
-
-#End Region
 
     ''' <summary>
     ''' On close, each table below is rebuilt from the in-memory lists and list boxes, then the

@@ -1,12 +1,7 @@
-Imports iBK_Library_Encoder
-Imports vbicq4
 Imports System.Threading
 
 Partial Public Class FormMain
 	Inherits System.Windows.Forms.Form
-
-#Region " Глобальные переменные "
-#End Region
 
 #Region "Функции работы с UI"
 
@@ -142,7 +137,7 @@ Partial Public Class FormMain
 
 #End Region
 
-#Region "Обработка kt4, ответы на события icq.dll"
+#Region "Обработка SignOnClient, ответы на события icq"
 
 	Private Sub icq_onConnect() Handles icq.Online
 		If Me.InvokeRequired Then
