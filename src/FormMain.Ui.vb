@@ -152,7 +152,7 @@ Partial Public Class FormMain
 		End If
 	End Sub
 
-	Private Sub icq_onDisconnect() Handles icq.Connected
+	Private Sub icq_onDisconnect() Handles icq.Disconnected
 		If Me.InvokeRequired Then
 			Me.BeginInvoke(New INVDISCON(AddressOf icq_onDisconnect))
 		Else

@@ -83,12 +83,12 @@ Partial Public Class SignOnClient
         End If
         If flap.Body.Data IsNot Nothing Then ArrayedFLap.AddRange(flap.Body.Data)
         cli.Send(ArrayedFLap.ToArray)
-        which_flap = (which_flap + 1) And &HFFFF                           '' Номер FLAPа двухбайтный
+        flapSequence = (flapSequence + 1) And &HFFFF                       '' Номер FLAPа двухбайтный
     End Sub
 
     Private Sub CloseConnection()
         If cli IsNot Nothing Then cli.Close()
-        flapcash.Clear()
+        flapCache.Clear()
     End Sub
 
     Private Function BuildCookieFrame() As FlapFrame
@@ -97,12 +97,12 @@ Partial Public Class SignOnClient
 
         flap.StartByte = 42
         flap.Channel = 1
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
 
         Dim ArrayedFLap As New List(Of Byte)
         ArrayedFLap.AddRange(New Byte() {0, 0, 0, 1})
         Dim tlvattrib As Tlv = Nothing
-        tlvattrib.SetBlockValue(6, byteArr)
+        tlvattrib.SetBlockValue(6, authCookie)
         ArrayedFLap.AddRange(tlvattrib.ToBytes)
 
         flap.Body.Data = ArrayedFLap.ToArray
@@ -137,7 +137,7 @@ Partial Public Class SignOnClient
 
         flap.StartByte = 42
         flap.Channel = 5
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
         flap.DataLength = 0
         flap.Body.Data = New Byte() {}
 

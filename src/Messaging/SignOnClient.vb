@@ -172,7 +172,7 @@ Partial Public Class SignOnClient
     Public Event MessageReceived As MessageHandler
     Public Event InfoReceived As InfoHandler
     Public Event BuddyUpdated As BuddyHandler
-    Public Event Connected As CompletedHandler
+    Public Event Disconnected As CompletedHandler
     Public Event StatusChanged As StatusHandler
     Public Port As Integer = 5190
     Public Host As String = "login.icq.com"
@@ -181,17 +181,15 @@ Partial Public Class SignOnClient
     Public StatusText As String
     Private Const AOLIMString As String = "AOL Instant Messenger (SM)"
     Private Const Version As Long = 1000581711912
-    Private Const inf As Integer = 208
-    Private which_flap As Int64
+    Private flapSequence As Int64
 
     Private coding As String
-    Private byteArr(0 To 255) As Byte
+    Private authCookie(0 To 255) As Byte
     Private flapStatus As UserStatus
     Private tlv_func As Tlv
-    Private flapcash As List(Of Byte) = New List(Of Byte)
+    Private flapCache As List(Of Byte) = New List(Of Byte)
 
     Private WithEvents cli As TcpTransport
-    Private SL As Boolean
 
     Private Function GetCapability(ByVal capa As Capability) As Byte()
         Select Case capa
@@ -1169,26 +1167,26 @@ Partial Public Class SignOnClient
             cli.Connect(Host, Port)
         Catch ex As Exception
             RaiseEvent Failed("Ошибка подключения: " & ex.Message)
-            RaiseEvent Connected()
+            RaiseEvent Disconnected()
         End Try
     End Sub
 
-    Private Sub Infinity(ByVal Data() As Byte, ByVal TotalBytes As Int32) Handles cli.DataReceived
+    Private Sub cli_DataReceived(ByVal Data() As Byte, ByVal TotalBytes As Int32) Handles cli.DataReceived
 
         Try
-            Dim flap_packatge(0 To TotalBytes - 1) As Byte
+            Dim flap_package(0 To TotalBytes - 1) As Byte
 
-            Array.Copy(Data, flap_packatge, TotalBytes)
-            flapcash.AddRange(flap_packatge)
+            Array.Copy(Data, flap_package, TotalBytes)
+            flapCache.AddRange(flap_package)
 
             While True '' Проверяем размер собранного буфера.
-                If flapcash.Count < 6 Then Exit Sub
-                Dim frameLength As UShort = ReadUInt16(flapcash.ToArray, 4)
-                If (frameLength + 6 > flapcash.Count) Then Exit Sub
-                ReDim flap_packatge(0 To frameLength + 6 - 1)
-                Array.Copy(flapcash.ToArray, flap_packatge, frameLength + 6)
-                flapcash.RemoveRange(0, frameLength + 6)
-                ProcessFlap(New FlapFrame(flap_packatge, 0))
+                If flapCache.Count < 6 Then Exit Sub
+                Dim frameLength As UShort = ReadUInt16(flapCache.ToArray, 4)
+                If (frameLength + 6 > flapCache.Count) Then Exit Sub
+                ReDim flap_package(0 To frameLength + 6 - 1)
+                Array.Copy(flapCache.ToArray, flap_package, frameLength + 6)
+                flapCache.RemoveRange(0, frameLength + 6)
+                ProcessFlap(New FlapFrame(flap_package, 0))
             End While
         Catch ex As Exception
             StatusText = "Ошибка"
@@ -1223,11 +1221,11 @@ Partial Public Class SignOnClient
                     For Each localat As Tlv In flap.Body.ParseTlvs(0, &HFFFF)
                         If localat.TlvType = 8 Then
                             RaiseEvent Failed(GetErrorText(ReadUInt16(localat.TlvValue, 0), coding))
-                            RaiseEvent Connected()
+                            RaiseEvent Disconnected()
                         End If
                         If localat.TlvType = 5 Then newservhost = System.Text.Encoding.ASCII.GetString(localat.TlvValue, 0, localat.TlvValue.Length)
                         If localat.TlvType = 6 Then
-                            byteArr = localat.TlvValue
+                            authCookie = localat.TlvValue
                             Dim chunk = newservhost.Split(":"c)
                             StatusText = "Подключение к выделенному серверу"
                             CloseConnection()                      '' Отключаем сокет.
@@ -1281,7 +1279,7 @@ Partial Public Class SignOnClient
                     For i As Int64 = LBound(flap.Body.Data) To UBound(flap.Body.Data) - 5
                         If ((flap.Body.Data(i) = 0) And (flap.Body.Data(i + 1) = 10)) Then
                             If flap.Body.Data(i + 4) = &H0 Then Exit For
-                            which_flap += flap.Body.Data(i + 4) - 96
+                            flapSequence += flap.Body.Data(i + 4) - 96
                             Exit For
                         End If
                     Next
@@ -1323,7 +1321,7 @@ Partial Public Class SignOnClient
                                         Dim str As String = ""
                                         Select Case localcoding
                                             Case &H2 : str = System.Text.Encoding.BigEndianUnicode.GetString(localstr_as_str, 0, localstr_as_str.Length)
-                                            Case &H3 : Dim win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251) : str = win1251.GetString(localstr_as_str, 0, localstr_as_str.Length)
+                                            Case &H3 : str = System.Text.Encoding.GetEncoding(1251).GetString(localstr_as_str, 0, localstr_as_str.Length)
                                             Case &H0 : str = System.Text.Encoding.GetEncoding(1251).GetString(localstr_as_str, 0, localstr_as_str.Length)
                                         End Select
 
@@ -1367,8 +1365,7 @@ Partial Public Class SignOnClient
                                                 Dim poslen As UInt16 = ReadUInt16(_tlv.TlvValue, 50)
                                                 If (cnt = &H1) And (ch = &H0) Then
                                                     '' message itself
-                                                    Dim utf16be As System.Text.Encoding = System.Text.Encoding.UTF8
-                                                    Dim msg As String = utf16be.GetString(_tlv.TlvValue, 53, poslen - 1)
+                                                    Dim msg As String = System.Text.Encoding.UTF8.GetString(_tlv.TlvValue, 53, poslen - 1)
                                                     msg = msg.Replace(Chr(0), "")
                                                     If (Len(msg) = 0) Then Exit Sub
                                                     InputFilter.Sanitize(msg)
@@ -1503,13 +1500,13 @@ Partial Public Class SignOnClient
 
     Private Function BuildHelloFrame() As FlapFrame
 
-        which_flap = Int(10)
+        flapSequence = 10
 
         Dim flap As FlapFrame
 
         flap.StartByte = 42
         flap.Channel = 1
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
         flap.DataLength = 12
 
         flap.Body.Family = 0
@@ -1529,7 +1526,7 @@ Partial Public Class SignOnClient
 
         flap.StartByte = 42
         flap.Channel = 2
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
         flap.Body.Family = &H17
         flap.Body.Subtype = 6
         flap.Body.Flags = 0
@@ -1558,7 +1555,7 @@ Partial Public Class SignOnClient
 
         flap.StartByte = 42
         flap.Channel = 2
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
         flap.Body.Family = &H17
         flap.Body.Subtype = 2
         flap.Body.Flags = 0
@@ -1574,11 +1571,10 @@ Partial Public Class SignOnClient
         ArrayedFLap.AddRange(tlvattrib.ToBytes)
 
         Dim md5F As New System.Security.Cryptography.MD5CryptoServiceProvider
-        Dim re As String = Convert.ToBase64String(md5F.ComputeHash(System.Text.Encoding.ASCII.GetBytes(userPass)))
 
         Dim z As New List(Of Byte)
         z.AddRange(System.Text.Encoding.ASCII.GetBytes(coding))
-        z.AddRange(Convert.FromBase64String(re))
+        z.AddRange(md5F.ComputeHash(System.Text.Encoding.ASCII.GetBytes(userPass)))
         z.AddRange(System.Text.Encoding.ASCII.GetBytes(AOLIMString))
 
         Dim hash() As Byte = md5F.ComputeHash(z.ToArray)
@@ -1648,7 +1644,7 @@ Partial Public Class SignOnClient
 
         flap.StartByte = 42
         flap.Channel = 2
-        flap.Sequence = which_flap
+        flap.Sequence = flapSequence
 
         flap.Body.Family = 2
         flap.Body.Subtype = 4
@@ -1671,7 +1667,7 @@ Partial Public Class SignOnClient
         With flap
             .StartByte = 42
             .Channel = 2
-            .Sequence = which_flap
+            .Sequence = flapSequence
             .Body.Family = Group
             .Body.Subtype = Type
             .Body.Flags = flags
