@@ -208,7 +208,7 @@ Partial Public Class FormMain
             End If
             ' At most one queued message is sent per tick, so the timeout in milliseconds sets the
             ' send rate. An empty uin marks a free slot.
-            For s As Short = 0 To 200 Step 1
+            For s As Short = 0 To MainBuffSize Step 1
                 If MainBuff(s).uin <> "" Then
                     icq.SendMessage(MainBuff(s).uin, MainBuff(s).msg)
                     MainBuff(s).uin = ""
@@ -269,10 +269,7 @@ Partial Public Class FormMain
                 ' 5}, removing user 2 turns 5 into 4.
                 For h As Integer = g To sp.Count - 1 Step 1
                     If sp(h) > sp(g) Then
-                        Dim y As Integer = sp(h)
-                        y = y - 1
-                        sp(h) = y
-                        y = Nothing
+                        sp(h) = sp(h) - 1
                     End If
                 Next
             Next

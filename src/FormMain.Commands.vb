@@ -121,7 +121,7 @@ Partial Public Class FormMain
                     Dim moder As String = GetAtrib(message)
                     If userbase.IsRegUser(moder) = True Then
                         ' SetModer is given the nick looked up from the UIN, not the UIN.
-                        SetModer((userbase.uin2nik(moder)), True)
+                        SetModer(userbase.uin2nik(moder), True)
                         Send("UIN " & moder & " получил статус модератора", uin, True)
                         Send(TextBox77.Text, moder, True)
 
@@ -135,7 +135,7 @@ Partial Public Class FormMain
                 If uin = text_admuin.Text Then
                     Dim moder As String = GetAtrib(message)
                     If userbase.IsRegUser(moder) = True Then
-                        SetModer((userbase.uin2nik(moder)), False)
+                        SetModer(userbase.uin2nik(moder), False)
                         Send("UIN " & moder & " потерял статус модератора", uin, True)
                         Send(TextBox78.Text, moder, True)
 

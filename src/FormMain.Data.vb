@@ -23,7 +23,7 @@ Partial Public Class FormMain
     ''' <summary>
     ''' VB array bounds are inclusive, so this holds 201 entries, indexes 0 through 200.
     ''' </summary>
-    Dim MainBuff(200) As uin_msg
+    Dim MainBuff(MainBuffSize) As uin_msg
 
     Dim online As Boolean = False 'òåêóùèé ñòàòóñ
     Public state As New List(Of Int64) 'èñòîðèÿ ïåðåõîäà ìåæäó èê-ñòàòóñàìè

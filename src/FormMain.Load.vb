@@ -43,7 +43,7 @@ Partial Public Class FormMain
             ' Strips the 9-character prefix before passing the rest on. For example,
             ' "passcode=abc" becomes "abc". A line without the prefix is used as the password as
             ' it stands.
-            If Strings.Left(st, 9) = "passcode=" Then st = GetPASS((Mid(st, 10, st.Length - 9)))
+            If Strings.Left(st, 9) = "passcode=" Then st = GetPASS(Mid(st, 10, st.Length - 9))
             text_PASS.Text = st
             text_admuin.Text = sr.ReadLine
             text_vikid.Text = sr.ReadLine
@@ -551,7 +551,7 @@ Partial Public Class FormMain
     Private Sub butt_savebase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_savebase.Click
         SaveDbUserInfo(text_user_uin.Text)
     End Sub
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_tousers.Click
+    Private Sub butt_tousers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_tousers.Click
         If list_moders.SelectedIndex = -1 Then Exit Sub
         ' The nick is read before RemoveAt, because removing the item changes the selection and
         ' Text.
@@ -559,7 +559,7 @@ Partial Public Class FormMain
         list_users.Items.Add(list_moders.Text)
         list_moders.Items.RemoveAt(list_moders.SelectedIndex)
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_tomoders.Click
+    Private Sub butt_tomoders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_tomoders.Click
         If list_users.SelectedIndex = -1 Then Exit Sub
         ' The nick is read before RemoveAt, because removing the item changes the selection and
         ' Text.

@@ -115,7 +115,7 @@ Partial Public Class FormMain
 		Dim k As UInt16
 		' Slots 1 to 200 are searched, so index 0 is never used. An empty uin marks a free slot.
 		' When all are taken, the message is dropped without notice.
-		For k = 1 To 200
+		For k = 1 To MainBuffSize
 			If MainBuff(k).uin = "" Then
 				MainBuff(k) = msg
 				Exit For
@@ -126,13 +126,13 @@ Partial Public Class FormMain
 	Public Function GetZagr() As Byte
 		Dim k As UInt16 = 0
 		Dim n As UInt16
-		For n = 1 To 200
+		For n = 1 To MainBuffSize
 			If MainBuff(n).uin <> "" Then k = k + 1
 		Next
 		' Share of the 200 slots in use, as a percent. The Double result is rounded into Byte with
 		' ties to even: 50 slots give 25, 1 slot gives 0.5 and then 0, 3 slots give 1.5 and then
 		' 2.
-		Return k * 100 / 200
+		Return k * 100 / MainBuffSize
 	End Function
 
 #End Region

@@ -31,7 +31,7 @@ Module userbase
         If Not (rs.EOF) Then
             RegisterUser = FormMain.TextBox57.Text & " " & rs.Fields("nick").Value
             rs.Close()
-            Return (RegisterUser)
+            Return RegisterUser
         Else
             rs.Close()
         End If
@@ -222,7 +222,7 @@ Module userbase
         End If
         rs.Fields("ban_by").Value = moder
         rs.Fields("ban_descr").Value = f_descr
-        rs.Fields("ban_to").Value = DateAdd("D", CDbl(days), Date.Now)
+        rs.Fields("ban_to").Value = DateAdd("D", days, Date.Now)
         rs.Update()
         rs.Close()
         rs = Nothing
@@ -442,15 +442,15 @@ Module userbase
             Select Case c.GetType.ToString
                 Case "System.Windows.Forms.TextBox", "System.Windows.Forms.ComboBox"
                     If c.Name = "text_PASS" Then
-                        WriteStringSett(c.Name.ToString, CreatePASS(c.Text))
+                        WriteStringSett(c.Name, CreatePASS(c.Text))
                     Else
-                        WriteStringSett(c.Name.ToString, c.Text)
+                        WriteStringSett(c.Name, c.Text)
                     End If
 
 
                 Case "System.Windows.Forms.CheckBox"
                     Dim ch As CheckBox = CType(c, CheckBox)
-                    WriteStringSett(ch.Name.ToString, CStr(ch.Checked))
+                    WriteStringSett(ch.Name, CStr(ch.Checked))
             End Select
         Next
     End Sub
