@@ -617,12 +617,12 @@ Partial Public Class FormMain
     End Sub
     Private Sub butt_add_uesercmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_add_uesercmd.Click
         ' Edit = False puts the dialog in add mode. Cancel leaves both lists unchanged.
-        dialod_set_usercmd.Edit = False
-        If dialod_set_usercmd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+        dialog_set_usercmd.Edit = False
+        If dialog_set_usercmd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
         Dim UCMD As user_cmd
-        UCMD.cmd = dialod_set_usercmd.text_usr_cmd.Text
-        UCMD.type = dialod_set_usercmd.combo_usr_cmd.Text
-        UCMD.path = dialod_set_usercmd.text_usr_cmd_path.Text
+        UCMD.cmd = dialog_set_usercmd.text_usr_cmd.Text
+        UCMD.type = dialog_set_usercmd.combo_usr_cmd.Text
+        UCMD.path = dialog_set_usercmd.text_usr_cmd_path.Text
         uCMDS.Add(UCMD)
         list_user_commands.Items.Add(UCMD.cmd)
         UCMD = Nothing
@@ -657,14 +657,14 @@ Partial Public Class FormMain
         selcmd = list_user_commands.Items.Item(list_user_commands.SelectedIndex)
         For i = 0 To uCMDS.Count - 1
             If uCMDS(i).cmd = selcmd Then
-                dialod_set_usercmd.text_usr_cmd.Text = uCMDS(i).cmd
-                dialod_set_usercmd.combo_usr_cmd.Text = uCMDS(i).type
-                dialod_set_usercmd.text_usr_cmd_path.Text = uCMDS(i).path
-                dialod_set_usercmd.Edit = True
-                If dialod_set_usercmd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
-                UCMD.cmd = dialod_set_usercmd.text_usr_cmd.Text
-                UCMD.type = dialod_set_usercmd.combo_usr_cmd.Text
-                UCMD.path = dialod_set_usercmd.text_usr_cmd_path.Text
+                dialog_set_usercmd.text_usr_cmd.Text = uCMDS(i).cmd
+                dialog_set_usercmd.combo_usr_cmd.Text = uCMDS(i).type
+                dialog_set_usercmd.text_usr_cmd_path.Text = uCMDS(i).path
+                dialog_set_usercmd.Edit = True
+                If dialog_set_usercmd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+                UCMD.cmd = dialog_set_usercmd.text_usr_cmd.Text
+                UCMD.type = dialog_set_usercmd.combo_usr_cmd.Text
+                UCMD.path = dialog_set_usercmd.text_usr_cmd_path.Text
                 uCMDS.RemoveAt(i)
                 list_user_commands.Items.RemoveAt(list_user_commands.SelectedIndex)
                 uCMDS.Add(UCMD)

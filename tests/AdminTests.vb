@@ -34,7 +34,7 @@ Public Class AdminTests
 
     Private Function FillCommand(ByVal cmd As String, ByVal path As String, ByVal ok As Boolean) As Func(Of Form, Boolean)
         Return Function(f)
-                   Dim d As telmebex.dialod_set_usercmd = CType(f, telmebex.dialod_set_usercmd)
+                   Dim d As telmebex.dialog_set_usercmd = CType(f, telmebex.dialog_set_usercmd)
                    d.text_usr_cmd.Text = cmd
                    d.combo_usr_cmd.SelectedIndex = 0
                    d.text_usr_cmd_path.Text = path
@@ -66,7 +66,7 @@ Public Class AdminTests
         cmds.SelectedItem = "faq600"
         Dim opened As String = Nothing
         DialogAction = Function(f)
-                           Dim d As telmebex.dialod_set_usercmd = CType(f, telmebex.dialod_set_usercmd)
+                           Dim d As telmebex.dialog_set_usercmd = CType(f, telmebex.dialog_set_usercmd)
                            opened = d.text_usr_cmd.Text & "|" & d.combo_usr_cmd.Text & "|" & d.text_usr_cmd_path.Text
                            d.text_usr_cmd.Text = "faq601"
                            d.text_usr_cmd_path.Text = fileB

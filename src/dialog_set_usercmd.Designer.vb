@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class dialod_set_usercmd
+Partial Class dialog_set_usercmd
     Inherits System.Windows.Forms.Form
 
     'Форма переопределяет dispose для очистки списка компонентов.
@@ -109,7 +109,7 @@ Partial Class dialod_set_usercmd
         Me.text_usr_cmd_path.Size = New System.Drawing.Size(257, 20)
         Me.text_usr_cmd_path.TabIndex = 2
         '
-        'dialod_set_usercmd
+        'dialog_set_usercmd
         '
         Me.AcceptButton = Me.OK_Button
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -126,7 +126,7 @@ Partial Class dialod_set_usercmd
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "dialod_set_usercmd"
+        Me.Name = "dialog_set_usercmd"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Пользовательская команда"

@@ -1,11 +1,11 @@
-Public Class dialod_set_usercmd
+Public Class dialog_set_usercmd
 
     ''' <summary>
     ''' False opens the dialog empty, to add a command; True keeps the values the caller set.
     ''' </summary>
     Public Edit As Boolean = False
 
-    Private Sub dialod_set_usercmd_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub dialog_set_usercmd_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Me.Visible And Not Edit Then
             text_usr_cmd.Text = ""
             combo_usr_cmd.SelectedIndex = 0
