@@ -73,9 +73,9 @@ Partial Public Class FormMain
             ' stored as ids 1, 2 and 3, whatever ids they had before.
             ss.MODIFY("id", i + 1)
             ss.MODIFY("vote", list_votes.Items(i))
-            ' The state array is read with the same index as list_votes, so it needs at least as
+            ' The votecounts array is read with the same index as list_votes, so it needs at least as
             ' many entries as the list box holds.
-            ss.MODIFY("v", state(i))
+            ss.MODIFY("v", votecounts(i))
             ss.UPDATE()
         Next
         ss.CLOSE()

@@ -25,8 +25,8 @@ Partial Public Class FormMain
     ''' </summary>
     Dim MainBuff(MainBuffSize) As uin_msg
 
-    Dim online As Boolean = False 'òåêóùèé ñòàòóñ
-    Public state As New List(Of Int64) 'èñòîðèÿ ïåðåõîäà ìåæäó èê-ñòàòóñàìè
+    Dim online As Boolean = False 'текущий статус
+    Public votecounts As New List(Of Int64) 'число голосов за каждый вариант list_votes
     Private ind As Int64 = 0
 
     Private list As New List(Of String)

@@ -147,10 +147,10 @@ Partial Public Class FormMain
             temp.SELECTSQL("select * from vote", False)
             Do While Not temp.EOF
                 list_votes.Items.Add(Trim(temp.GETVALUE("vote")))
-                ' state is filled in step with list_votes, so item i of each describes the same
+                ' votecounts is filled in step with list_votes, so item i of each describes the same
                 ' vote. Both must be added to and removed from together. Unlike the vote text, the
                 ' value of v is not trimmed.
-                state.Add(temp.GETVALUE("v"))
+                votecounts.Add(temp.GETVALUE("v"))
                 temp.MOVENEXT()
             Loop
             temp.CLOSE()

@@ -178,9 +178,9 @@ Partial Public Class FormMain
 				End If
 			Next
 			Me.list_votes.Items.Add(label)
-			' state runs in step with list_votes, so state(i) counts votes for item i. Every new
+			' votecounts runs in step with list_votes, so votecounts(i) counts votes for item i. Every new
 			' option starts at zero.
-			state.Add(0)
+			votecounts.Add(0)
 			Me.RefStat()
 		End If
 	End Sub
@@ -206,16 +206,16 @@ Partial Public Class FormMain
 		If Me.list_votes.SelectedIndex <> -1 Then
 			' The count goes first because it is indexed by SelectedIndex, and removing the list
 			' item changes SelectedIndex.
-			state.RemoveAt(Me.list_votes.SelectedIndex)
+			votecounts.RemoveAt(Me.list_votes.SelectedIndex)
 			Me.list_votes.Items.RemoveAt(Me.list_votes.SelectedIndex)
 			Me.RefStat()
 		End If
 	End Sub
 
 	Private Sub butt_cleanvote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butt_cleanvote.Click
-		' Counts are reset but the options stay, so state keeps the same length as list_votes.
-		For counter As Long = 0 To Me.state.Count - 1
-			Me.state(counter) = 0
+		' Counts are reset but the options stay, so votecounts keeps the same length as list_votes.
+		For counter As Long = 0 To Me.votecounts.Count - 1
+			Me.votecounts(counter) = 0
 		Next
 		userbase.CleanupVoted()
 		Me.RefStat()
@@ -232,16 +232,16 @@ Partial Public Class FormMain
 	End Function
 
 	Public Sub iVote(ByVal id As Long)
-		' id is 1-based, matching the numbers from GetVotes. Id 1 adds to state(0), and an id
+		' id is 1-based, matching the numbers from GetVotes. Id 1 adds to votecounts(0), and an id
 		' outside 1..Count throws.
-		Me.state(id - 1) += 1
+		Me.votecounts(id - 1) += 1
 		Me.RefStat()
 	End Sub
 
 	Public Sub RefStat()
 		Dim s As String = ""
 		For counter As Long = 0 To Me.list_votes.Items.Count - 1
-			s = s & Me.list_votes.Items(counter) & " - " & Me.state(counter) & vbNewLine
+			s = s & Me.list_votes.Items(counter) & " - " & Me.votecounts(counter) & vbNewLine
 		Next
 		Me.text_votesres.Text = s
 	End Sub

@@ -206,7 +206,7 @@ Public Class ChatTests
     Private Shared Function AddVoteOptions(ByVal ParamArray names() As String) As Integer
         For Each v As String In names
             Main.list_votes.Items.Add(v)
-            Main.state.Add(0)
+            Main.votecounts.Add(0)
         Next
         Main.RefStat()
         Return Main.list_votes.Items.Count
@@ -215,7 +215,7 @@ Public Class ChatTests
     Private Shared Sub RemoveVoteOptions(ByVal count As Integer)
         For i As Integer = 1 To count
             Main.list_votes.Items.RemoveAt(Main.list_votes.Items.Count - 1)
-            Main.state.RemoveAt(Main.state.Count - 1)
+            Main.votecounts.RemoveAt(Main.votecounts.Count - 1)
         Next
         Main.RefStat()
         Main.check_voteson.Checked = False
@@ -479,11 +479,11 @@ Public Class ChatTests
             Assert.Contains(Main.TextBox93.Text, Ask("543001", "ivote " & n + 1))
             Assert.Contains(Main.TextBox95.Text, Ask("543001", "ivote " & n - 1))
             Assert.Contains(Main.TextBox96.Text, Ask("543001", "ivote " & n))
-            Assert.Equal(1L, Main.state(n - 2))
-            Assert.Equal(0L, Main.state(n - 1))
+            Assert.Equal(1L, Main.votecounts(n - 2))
+            Assert.Equal(0L, Main.votecounts(n - 1))
             Assert.Contains("да543 - 1" & vbNewLine & "нет543 - 0", Main.text_votesres.Text)
             Assert.Contains(Main.TextBox95.Text, Ask("543002", "ivote " & n - 1))
-            Assert.Equal(2L, Main.state(n - 2))
+            Assert.Equal(2L, Main.votecounts(n - 2))
         Finally
             RemoveVoteOptions(2)
         End Try
