@@ -13,9 +13,9 @@ Partial Public Class SignOnClient
         Dim Flags As UShort '' ( 0 to 65535 )
         Dim RequestId As UInt32 '' ( 0 to 4294967295 )
         Dim Data As Byte()
-        Public Sub New(ByRef INdata() As Byte, ByVal start As Integer, ByVal l As Integer, ByVal ft As Byte)
+        Public Sub New(ByRef INdata() As Byte, ByVal start As Integer, ByVal length As Integer, ByVal channel As Byte)
 
-            Dim highlevel As Boolean = IIf(ft <> 2, True, False)
+            Dim highlevel As Boolean = channel <> 2
 
             Family = ReadUInt16(INdata, 0 + start) '' 0000 Первая группа.
 
@@ -29,13 +29,13 @@ Partial Public Class SignOnClient
 
 
             If highlevel Then
-                ReDim Data(0 To l - 1)
-                For i = 0 To l - 1
+                ReDim Data(0 To length - 1)
+                For i = 0 To length - 1
                     Data(i) = INdata(start + i)
                 Next
             Else
-                ReDim Data(0 To l - 1 - 10)
-                For i = 0 To l - 1 - 10
+                ReDim Data(0 To length - 1 - 10)
+                For i = 0 To length - 1 - 10
                     Data(i) = INdata(start + i + 10)
                 Next
             End If
