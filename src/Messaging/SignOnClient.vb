@@ -1442,20 +1442,20 @@ Partial Public Class SignOnClient
     End Function
 
     Private Shared Function ReadTlvs(ByVal Data() As Byte, _
-       Optional ByVal LL As UInt16 = 0, Optional ByVal TLVcount As UShort = 65535) As Tlv()
+       Optional ByVal Offset As UInt16 = 0, Optional ByVal TLVcount As UShort = 65535) As Tlv()
 
 
-        Dim fc As UInt16 = 0
+        Dim count As UInt16 = 0
         Dim arr As New List(Of Tlv)
-        Dim oa As Tlv
-        Do Until LL = Data.Length Or fc = TLVcount
-            oa.TlvType = ReadUInt16(Data, LL + 0)
-            oa.TlvLength = ReadUInt16(Data, LL + 2)
-            ReDim oa.TlvValue(0 To oa.TlvLength - 1)
-            Array.Copy(Data, LL + 4, oa.TlvValue, 0, oa.TlvLength)
-            fc += 1
-            LL += (4 + oa.TlvLength)
-            arr.Add(oa)
+        Dim item As Tlv
+        Do Until Offset = Data.Length Or count = TLVcount
+            item.TlvType = ReadUInt16(Data, Offset + 0)
+            item.TlvLength = ReadUInt16(Data, Offset + 2)
+            ReDim item.TlvValue(0 To item.TlvLength - 1)
+            Array.Copy(Data, Offset + 4, item.TlvValue, 0, item.TlvLength)
+            count += 1
+            Offset += (4 + item.TlvLength)
+            arr.Add(item)
         Loop
         ReadTlvs = arr.ToArray
     End Function
